@@ -1,0 +1,52 @@
+Partial Class Ctrl006
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextBox45 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox44 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox43 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox42 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents lbl09 As System.Windows.Forms.Label
+    Friend WithEvents chk63 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk62 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk61 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk60 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk59 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk58 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk57 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox41 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox50 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox49 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox48 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents TextBox47 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents lbl10 As System.Windows.Forms.Label
+    Friend WithEvents chk70 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk69 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk68 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk67 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk66 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk65 As System.Windows.Forms.CheckBox
+    Friend WithEvents chk64 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox46 As System.Windows.Forms.TextBox
+    Friend WithEvents lblIndicador As System.Windows.Forms.Label
+    Public WithEvents btnBorrar As System.Windows.Forms.Button
+    Friend WithEvents Navegador1 As System.Windows.Forms.Button
+    Friend WithEvents Navegador2 As System.Windows.Forms.Button
+    Friend WithEvents Barra1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Barra2 As System.Windows.Forms.ProgressBar
+    Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents LineShape2 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape1 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents Barra3 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Barra4 As System.Windows.Forms.ProgressBar
+    Friend WithEvents LineShape6 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape5 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape4 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape3 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape13 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape12 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape11 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape10 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape9 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape8 As Microsoft.VisualBasic.PowerPacks.LineShape
+    Friend WithEvents LineShape7 As Microsoft.VisualBasic.PowerPacks.LineShape
+End Class
