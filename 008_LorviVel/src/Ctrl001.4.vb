@@ -57,20 +57,24 @@ Partial Friend Class Ctrl001
                 '---------------------------------------------------
                 '          MAESTROS DE USUARIOS CON HUELLA
                 '---------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MAC"
                 Dim MC As New Ctrl038
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MC.ShowDialog(Me)
+#End If
 
                 '---------------------------------------------------
                 '               MAESTROS DE EMPRESAS
                 '---------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MAF"
                 Dim [ME] As New Ctrl067
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 [ME].ShowDialog(Me)
+#End If
 
                 '---------------------------------------------------
                 '               MAESTROS DE TIPOS DE HORARIO
@@ -105,21 +109,25 @@ Partial Friend Class Ctrl001
                 '---------------------------------------------------
                 '               MAESTROS DE CALENDARIOS
                 '---------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MA9"
                 Dim MCL As New Ctrl075
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MCL.ShowDialog(Me)
+#End If
 
 
                 '--------------------------------------------------
                 '               MAESTROS DE INCIDENCIAS
                 '--------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MAX"
                 Dim MIN As New Ctrl066
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MIN.ShowDialog(Me)
+#End If
 
 
                 '--------------------------------------------------
@@ -167,11 +175,13 @@ Partial Friend Class Ctrl001
                 '------------------------------------------------------
                 '               MAESTROS DE TARJETAS HID
                 '------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MAY"
                 Dim MIHID As New Ctrl042
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MIHID.ShowDialog(Me)
+#End If
 
                 '-----------------------------------------------------
                 '               MANTENIMIENTO DE PLANES
@@ -292,11 +302,13 @@ Partial Friend Class Ctrl001
                 '-------------------------------------------------------------
                 '               VISUALIZACION DE MOVIMIENTOS
                 '-------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MTU"
                 Dim MTU As New Ctrl019
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MTU.ShowDialog(Me)
+#End If
 
                 '-------------------------------------------------------------
                 '               MANTENIMIENTO DE TARJETAS
@@ -332,11 +344,13 @@ Partial Friend Class Ctrl001
                 '---------------------------------------------------------------
                 '               CONFIGURACION DE INCIDENCIAS
                 '--------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MIU"
                 Dim MIU As New Ctrl016
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MIU.ShowDialog(Me)
+#End If
 
                 '---------------------------------------------------------------
                 '               CREACION DE INCIDENCIAS
@@ -413,21 +427,25 @@ Partial Friend Class Ctrl001
                 '-------------------------------------------------------------
                 '               OTROS INFORMES DE INCIDENCIAS
                 '--------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MIZ"
                 Dim MIZI As New Ctrl045
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MIZI.ShowDialog(Me)
+#End If
 
 
                 '------------------------------------------------------------
                 '               INCIDENCIAS DE RELOJ
                 '------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MIQ"
                 Dim MIR As New Ctrl057
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 MIR.ShowDialog(Me)
+#End If
 
                 '-----------------------------------------------------------
                 '               INCIDENCIAS SEGURIDAD
@@ -441,11 +459,13 @@ Partial Friend Class Ctrl001
                 '--------------------------------------------------------------
                 '               CONFIGURACION BOTONERA
                 '--------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MUI"
                 Dim CONBOT As New Ctrl076
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 CONBOT.ShowDialog()
+#End If
 
 
                 '-----------------------------------------------------------
@@ -549,11 +569,13 @@ Partial Friend Class Ctrl001
                 '--------------------------------------------------------------------------------
                 '               ENVIAR UPDATE FTP
                 '--------------------------------------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MUJ"
                 Dim UENF As New Ctrl054
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 UENF.ShowDialog()
+#End If
 
                 '--------------------------------------------------------------------------------
                 '               CONFIGURAR BBDD
@@ -575,11 +597,13 @@ Partial Friend Class Ctrl001
                 '-------------------------------------------------
                 '     MODIFICAR BBDD
                 '--------------------------------------------------
+#If FORMULARIOS_AUSENTES Then
             Case "MUA"
                 Dim UMODBD As New Ctrl025
                 ' Comienza el tratamiento de errores localmente
                 On Error Resume Next
                 UMODBD.ShowDialog()
+#End If
                 '----------------------------------------------------------------
                 '             RECONFIGURAR SERVICIO CREACION BBDD
                 '----------------------------------------------------------------

@@ -83,11 +83,11 @@ Friend Class Ctrl041
         ' Adding one month and then going back by the day of the month lands on the end of the
         ' current month. For example, 15/03/2024 + 1 month = 15/04/2024, minus 15 days =
         ' 31/03/2024.
-        Fecha2 = DateAdd("d", -Day(Fecha1), DateAdd("m", 1, Fecha1))
+        Fecha2 = DateAdd("d", -DateAndTime.Day(Fecha1), DateAdd("m", 1, Fecha1))
         ' Dates are shown as dd/MM/yy. The year keeps only its last two digits, so 2024 becomes
         ' "24".
         Me.TextBox1.Text = "01/" & Format(Month(Fecha1), "00") & "/" & Mid(Format(Year(Fecha1), "0000"), 3, 2)
-        Me.TextBox2.Text = Format(Day(Fecha2), "00") & "/" & Format(Month(Fecha2), "00") & "/" & Mid(Format(Year(Fecha2), "0000"), 3, 2)
+        Me.TextBox2.Text = Format(DateAndTime.Day(Fecha2), "00") & "/" & Format(Month(Fecha2), "00") & "/" & Mid(Format(Year(Fecha2), "0000"), 3, 2)
 
         Me.ToolTip1.SetToolTip(btnImprimirOk, Cargar_Idioma("Ctrl063", "Command1"))
         Me.ToolTip1.SetToolTip(btnImprimirSalir, Cargar_Idioma("Ctrl063", "Command2"))

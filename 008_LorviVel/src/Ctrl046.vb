@@ -68,9 +68,9 @@ Friend Class Ctrl046
             Do While Len(Nom_Dir) <> 0
 
                 I = I + 1
-                ' "Jalnotor+Data_" is 9 characters, so starting at character 10 keeps only the
+                ' "Jalnotor+Data_" is 14 characters, so starting at character 15 keeps only the
                 ' installation name: "Jalnotor+Data_Norte" becomes "Norte".
-                .Item(0, I).Value = Mid(Nom_Dir, 10, Len(Nom_Dir))
+                .Item(0, I).Value = Mid(Nom_Dir, 15, Len(Nom_Dir))
 
                 Nom_Dir = Dir()
 

@@ -60,7 +60,7 @@ Partial Module LorviVelF
         Dim BloqueXXX As String
         Dim Partes_Linea As String
 
-        LorviVel.LorviVel.ORIGEN_GENERAL = Origen
+        Global.LorviVel.LorviVel.ORIGEN_GENERAL = Origen
 
         Dim Cnx As New OleDb.OleDbConnection(LorviVel.conexionMDB)
         dataAdapter = New OleDb.OleDbDataAdapter
@@ -514,7 +514,7 @@ Sig00:
                         "Year(xDate) = " & Year(FechaXX)
 
                         Comando = Comando & " And Month(xDate) = " & Month(FechaXX)
-                        Comando = Comando & " And Day(xDate) = " & Day(FechaXX)
+                        Comando = Comando & " And Day(xDate) = " & DateAndTime.Day(FechaXX)
                         Comando = Comando & " And Hour(xDate) = " & Hour(FechaXX)
                         Comando = Comando & " And Minute(xDate) = " & Minute(FechaXX)
                         Comando = Comando & " And Second(xDate) = " & Second(FechaXX)
@@ -609,13 +609,13 @@ Sig00:
                         ' Photo-ID lines have no FTag lookup, so Foto is left empty.
                         GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Foto", "")
 
-                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tag", LorviVel.LorviVel.Cargar_Idioma("Ctrl053", "label2(0)") & " " & LorviVel.Mensaje("Ctrl001", 120))
+                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tag", Global.LorviVel.LorviVel.Cargar_Idioma("Ctrl053", "label2(0)") & " " & LorviVel.Mensaje("Ctrl001", 120))
 
                         GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tipo_Movimiento", Tclave)
 
-                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Periferico", LorviVel.LorviVel.Cargar_Idioma("Ctrl042", "label2(0)") & " " & PerifericoFoto)
+                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Periferico", Global.LorviVel.LorviVel.Cargar_Idioma("Ctrl042", "label2(0)") & " " & PerifericoFoto)
 
-                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Nombre", LorviVel.LorviVel.Cargar_Idioma("Ctrl050", "label1(0)") & " " & TagName)
+                        GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Nombre", Global.LorviVel.LorviVel.Cargar_Idioma("Ctrl050", "label1(0)") & " " & TagName)
 
                         GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "FechaHora", FechaXX)
 
@@ -753,7 +753,7 @@ L3:
                     "Year(xDate) = " & Year(FechaXX)
 
                     Comando = Comando & " And Month(xDate) = " & Month(FechaXX)
-                    Comando = Comando & " And Day(xDate) = " & Day(FechaXX)
+                    Comando = Comando & " And Day(xDate) = " & DateAndTime.Day(FechaXX)
                     Comando = Comando & " And Hour(xDate) = " & Hour(FechaXX)
                     Comando = Comando & " And Minute(xDate) = " & Minute(FechaXX)
                     Comando = Comando & " And Second(xDate) = " & Second(FechaXX)
@@ -898,14 +898,14 @@ L3:
                     ' TelefonoXX carries FTag.xPhoto for this tag, or an empty value when the tag
                     ' has no FTag row.
                     GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Foto", TelefonoXX)
-                    GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tag", LorviVel.LorviVel.Cargar_Idioma("Ctrl053", "label2(0)") & " " & Tag)
+                    GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tag", Global.LorviVel.LorviVel.Cargar_Idioma("Ctrl053", "label2(0)") & " " & Tag)
 
                     ' Only the popup file gets type 0. The saved row keeps the decoded type, which
                     ' is also what the texts below are chosen from.
                     If Tag = 0 Then Tipo_Movimiento = 0
 
                     GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Tipo_Movimiento", Tipo_Movimiento)
-                    GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Periferico", LorviVel.LorviVel.Cargar_Idioma("Ctrl042", "label2(0)") & " " & Periferico)
+                    GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Periferico", Global.LorviVel.LorviVel.Cargar_Idioma("Ctrl042", "label2(0)") & " " & Periferico)
                     GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "Nombre", Trim(LorviVel.Validar(dataRow.Item("xName"))))
                     GrabaINI(".\Mvtos\" & ArchivoMsg & ".Jalnotor", "Movimiento", "FechaHora", FechaXX)
 

@@ -59,5 +59,34 @@ Module LorviVelF
     ''' </summary>
     Public Anterior_Tick_Dyndns As Double
     Public Anterior_IP_Dyndns As String
+    Private Anterior_Nombre_Dyndns As String
+
+    ''' <summary>
+    ''' The panel's or plate reader's address (xIP, xIPLec...) as IPAddress.Parse takes it. A
+    ''' numeric address is returned as it is. A host name (dynamic DNS) is looked up and its IPv4
+    ''' address kept for a minute in Anterior_IP_Dyndns, so the timers don't resolve it on every
+    ''' tick. A name that cannot be resolved is returned unchanged.
+    ''' </summary>
+    Public Function Convertir_IP(ByVal Direccion As String) As String
+        Dim Ip As System.Net.IPAddress = Nothing
+
+        Direccion = Trim(Direccion)
+        If Direccion = "" OrElse System.Net.IPAddress.TryParse(Direccion, Ip) Then Return Direccion
+        If Direccion = Anterior_Nombre_Dyndns And Anterior_IP_Dyndns <> "" And Environment.TickCount - Anterior_Tick_Dyndns < 60000 Then
+            Return Anterior_IP_Dyndns
+        End If
+        Try
+            For Each Ip In System.Net.Dns.GetHostAddresses(Direccion)
+                If Ip.AddressFamily = AddressFamily.InterNetwork Then
+                    Anterior_Nombre_Dyndns = Direccion
+                    Anterior_IP_Dyndns = Ip.ToString
+                    Anterior_Tick_Dyndns = Environment.TickCount
+                    Return Anterior_IP_Dyndns
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Return Direccion
+    End Function
 
 End Module

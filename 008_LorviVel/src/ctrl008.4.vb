@@ -88,31 +88,31 @@ Partial Friend Class Ctrl008
         ' Sw_Lector_Conectado unchanged.
         If Mid$(Trama_Entrada, 1, 2) = "@E" Then
             If Mid$(Trama_Entrada, 1, 3) = "@E1" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 51), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 51), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 3) = "@E2" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 52), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 52), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 3) = "@E3" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 53), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 53), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 3) = "@E4" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 56), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 56), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 3) = "@E5" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 57), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 57), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 3) = "@E6" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl008", 58), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl008", 58), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             ElseIf Mid$(Trama_Entrada, 1, 4) = "NOIP" Then
-                MsgBox(LorviVel.LorviVel.Mensaje("Ctrl032", 51), MsgBoxStyle.Information, LorviVel.LorviVel.Mensaje("General", 5005))
+                MsgBox(Global.LorviVel.LorviVel.Mensaje("Ctrl032", 51), MsgBoxStyle.Information, Global.LorviVel.LorviVel.Mensaje("General", 5005))
                 Sw_Lector_Conectado = False
                 Exit Sub
             End If

@@ -42,6 +42,7 @@ Module LorviVel
     Public Nivel_Usuario As Double                  'Nivel de seguridad del usuario
     Public SW_CONECTADO As Boolean                  'true, está conectado, false, está desconectado
     Public IMPOREXPOR_AUTOMATICA As Boolean         'TRUE=automatica, false== manual
+    Public SW_MATRICULAS As Boolean                 'gestion de matriculas (FConfig 106 xVal1 = 1)
     Public Sw_Bloqueo_IP As Boolean                 'El mecanismo de bloqueo de videos hay que activarlo correctamente
     Public Fecha_Inicio As Date              'para operar con fechas
     Public Fecha_Fin As Date                 'para operar con fechas
@@ -521,6 +522,16 @@ Salir:
                 TIPO_CONEXION = "USBHID"
             End If
 
+        End If
+
+        SW_MATRICULAS = False
+        Consulta = "Select * from FConfig Where xCode = ?"
+        Adaptador = New OleDb.OleDbDataAdapter(Consulta, Conex)
+        Adaptador.SelectCommand.Parameters.AddWithValue("@xCode", 106)
+        Ds.Clear()
+        Adaptador.Fill(Ds)
+        If Ds.Tables(0).Rows.Count <> 0 Then
+            SW_MATRICULAS = Valor(Validar(Ds.Tables(0).Rows(0).Item("xVal1"))) = 1
         End If
 
         Conex.Close()
@@ -1308,6 +1319,33 @@ Salir:
         If Err.Number = 5 Then Resume Next
         MsgBox(Err.Number & " " & Err.Description)
         End
+
+    End Sub
+
+    ''' <summary>
+    ''' Appends one line to the monthly file .\Log\Trace_yyyyMM.txt: the user name cut or padded
+    ''' with NUL characters to 15, then the time and Texto.
+    ''' </summary>
+    Public Sub Grabar_Anotacion(ByVal Texto As String)
+        ' Generamos los datos a grabar:
+
+        Dim Mensaje As String
+        Dim NF As Integer
+
+
+        ' Cogemos el nombre de usuario:
+
+        Mensaje = Mid(Usuario_Aplicacion & New String(Chr(0), 15), 1, 15) & Format(Now, "dd/MM/yy hh:mm:ss") & " " & Texto
+
+        ' hh in the timestamp is the 12-hour clock with no AM/PM mark, so 01:00 and 13:00 both log
+        ' as 01.
+        NF = FreeFile()
+        ' The path is relative to the current directory. The Log folder must already exist,
+        ' because Append mode creates the file but not the folder.
+        FileOpen(NF, ".\Log\Trace_" & Format(Now, "yyyyMM") & ".txt", OpenMode.Append)
+        ' WriteLine writes the string inside double quotes.
+        WriteLine(NF, Mensaje)
+        FileClose(NF)
 
     End Sub
 

@@ -2305,31 +2305,5 @@ SIGUE_NO_LEER:
         Convertir_A_Bloque = Direccion \ 64
     End Function
 
-    ''' <summary>
-    ''' Appends one line to the monthly file .\Log\Trace_yyyyMM.txt: the user name cut or padded
-    ''' with NUL characters to 15, then the time and Texto.
-    ''' </summary>
-    Private Sub Grabar_Anotacion(ByVal Texto As String)
-        ' Generamos los datos a grabar:
-
-        Dim Mensaje As String
-        Dim NF As Integer
-
-
-        ' Cogemos el nombre de usuario:
-
-        Mensaje = Mid(Usuario_Aplicacion & New String(Chr(0), 15), 1, 15) & Format(Now, "dd/MM/yy hh:mm:ss") & " " & Texto
-
-        ' hh in the timestamp is the 12-hour clock with no AM/PM mark, so 01:00 and 13:00 both log
-        ' as 01.
-        NF = FreeFile()
-        ' The path is relative to the current directory. The Log folder must already exist,
-        ' because Append mode creates the file but not the folder.
-        FileOpen(NF, ".\Log\Trace_" & Format(Now, "yyyyMM") & ".txt", OpenMode.Append)
-        ' WriteLine writes the string inside double quotes.
-        WriteLine(NF, Mensaje)
-        FileClose(NF)
-
-    End Sub
 
 End Module
