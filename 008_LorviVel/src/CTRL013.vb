@@ -46,21 +46,21 @@ Friend Class Ctrl013
     ''' </summary>
     Dim baseFnt As BaseFont = BaseFont.CreateFont(UNIDAD_WINDOWS & ":\windows\fonts\arial.ttf", System.Text.Encoding.GetEncoding(1251).BodyName, True)
 
-    Dim myfont10B As Font = New Font(FontFactory.GetFont("Tahoma", 10, Font.BOLD))
-    Dim myfont9B As Font = New Font(FontFactory.GetFont("Tahoma", 9, Font.BOLD))
-    Dim myfont8B As Font = New Font(FontFactory.GetFont("Tahoma", 8, Font.BOLD))
+    Dim myfont10B As Font = New Font(FontFactory.GetFont("Tahoma", 10, iTextSharp.text.Font.BOLD))
+    Dim myfont9B As Font = New Font(FontFactory.GetFont("Tahoma", 9, iTextSharp.text.Font.BOLD))
+    Dim myfont8B As Font = New Font(FontFactory.GetFont("Tahoma", 8, iTextSharp.text.Font.BOLD))
 
-    Dim myfont10 As Font = New Font(FontFactory.GetFont("Tahoma", 10, Font.NORMAL))
-    Dim myfont9 As Font = New Font(FontFactory.GetFont("Tahoma", 9, Font.NORMAL))
-    Dim myfont8 As Font = New Font(FontFactory.GetFont("Tahoma", 8, Font.NORMAL))
+    Dim myfont10 As Font = New Font(FontFactory.GetFont("Tahoma", 10, iTextSharp.text.Font.NORMAL))
+    Dim myfont9 As Font = New Font(FontFactory.GetFont("Tahoma", 9, iTextSharp.text.Font.NORMAL))
+    Dim myfont8 As Font = New Font(FontFactory.GetFont("Tahoma", 8, iTextSharp.text.Font.NORMAL))
 
-    Dim Cmyfont10B As Font = New Font(baseFnt, 10, Font.BOLD)
-    Dim Cmyfont9B As Font = New Font(baseFnt, 9, Font.BOLD)
-    Dim Cmyfont8B As Font = New Font(baseFnt, 8, Font.BOLD)
+    Dim Cmyfont10B As Font = New Font(baseFnt, 10, iTextSharp.text.Font.BOLD)
+    Dim Cmyfont9B As Font = New Font(baseFnt, 9, iTextSharp.text.Font.BOLD)
+    Dim Cmyfont8B As Font = New Font(baseFnt, 8, iTextSharp.text.Font.BOLD)
 
-    Dim Cmyfont10 As Font = New Font(baseFnt, 10, Font.NORMAL)
-    Dim Cmyfont9 As Font = New Font(baseFnt, 9, Font.NORMAL)
-    Dim Cmyfont8 As Font = New Font(baseFnt, 8, Font.NORMAL)
+    Dim Cmyfont10 As Font = New Font(baseFnt, 10, iTextSharp.text.Font.NORMAL)
+    Dim Cmyfont9 As Font = New Font(baseFnt, 9, iTextSharp.text.Font.NORMAL)
+    Dim Cmyfont8 As Font = New Font(baseFnt, 8, iTextSharp.text.Font.NORMAL)
 
 
     Dim Fuente As Font

@@ -30,12 +30,12 @@ Partial Friend Class Ctrl071
     Dim INTERLINEADO As Double = 80
     Dim Posicion_Linea As Double
     Dim Columnas(13) As Double
-    Dim myfont10 As Font = New Font(FontFactory.GetFont("Tahoma", 10, Font.NORMAL))
-    Dim myfont9 As Font = New Font(FontFactory.GetFont("Tahoma", 9, Font.NORMAL))
-    Dim myfont8 As Font = New Font(FontFactory.GetFont("Tahoma", 8, Font.NORMAL))
-    Dim myfont10B As Font = New Font(FontFactory.GetFont("Tahoma", 10, Font.BOLD))
-    Dim myfont9B As Font = New Font(FontFactory.GetFont("Tahoma", 9, Font.BOLD))
-    Dim myfont8B As Font = New Font(FontFactory.GetFont("Tahoma", 8, Font.BOLD))
+    Dim myfont10 As Font = New Font(FontFactory.GetFont("Tahoma", 10, iTextSharp.text.Font.NORMAL))
+    Dim myfont9 As Font = New Font(FontFactory.GetFont("Tahoma", 9, iTextSharp.text.Font.NORMAL))
+    Dim myfont8 As Font = New Font(FontFactory.GetFont("Tahoma", 8, iTextSharp.text.Font.NORMAL))
+    Dim myfont10B As Font = New Font(FontFactory.GetFont("Tahoma", 10, iTextSharp.text.Font.BOLD))
+    Dim myfont9B As Font = New Font(FontFactory.GetFont("Tahoma", 9, iTextSharp.text.Font.BOLD))
+    Dim myfont8B As Font = New Font(FontFactory.GetFont("Tahoma", 8, iTextSharp.text.Font.BOLD))
     Dim Contador_Paginas As Double
     Dim Contador_Lineas As Double
     Dim Texto As Phrase = New Phrase
