@@ -956,9 +956,9 @@ Salir_Crear_Txt:
     '--------- Crear Xml.
     Private Sub Crear_Xml()
 
-        Dim elemRoot As Xml.XmlNode, elem As Xml.XmlNode, elemtext As Xml.XmlNode, I As Integer, elem1 As Xml.XmlAttribute
-        Dim elemCardOut As Xml.XmlNode, elemNbOut As Xml.XmlNode, elemMacro As Xml.XmlNode, Descrip As String, pro As System.Diagnostics.Process
-        Dim xmldoc As New Xml.XmlDocument
+        Dim elemRoot As System.Xml.XmlNode, elem As System.Xml.XmlNode, elemtext As System.Xml.XmlNode, I As Integer, elem1 As System.Xml.XmlAttribute
+        Dim elemCardOut As System.Xml.XmlNode, elemNbOut As System.Xml.XmlNode, elemMacro As System.Xml.XmlNode, Descrip As String, pro As System.Diagnostics.Process
+        Dim xmldoc As New System.Xml.XmlDocument
         Dim ElemSiteO As Double
 
         On Error GoTo Salir_Crear_Xml

@@ -649,12 +649,12 @@ Err_Crear_Txt:
     End Sub
 
     Private Sub Crear_Xml()
-        Dim Doc As New Xml.XmlDocument
-        Dim Nodo As Xml.XmlAttribute
-        Dim Raiz, Reg As Xml.XmlNode
+        Dim Doc As New System.Xml.XmlDocument
+        Dim Nodo As System.Xml.XmlAttribute
+        Dim Raiz, Reg As System.Xml.XmlNode
         Dim Texto As String
-        Dim Nodo1 As Xml.XmlNode
-        Dim Nodo2 As Xml.XmlNode
+        Dim Nodo1 As System.Xml.XmlNode
+        Dim Nodo2 As System.Xml.XmlNode
         Dim I As Integer
 
         On Error GoTo Err_Crear_Xml
