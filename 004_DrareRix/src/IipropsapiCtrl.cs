@@ -18,6 +18,29 @@ namespace DrareRix {
     public interface IipropsapiCtrl {
         
         /// <summary>
+        /// Connection settings read and set before Open and Connect, and the UID that Connect
+        /// takes. Properties come before the methods, below DispId 80; their numbers and their
+        /// place in the vtable are not read from the control's type library: check them against it.
+        /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(1)))]
+        string IPAddr { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(2)))]
+        int HttpPort { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(3)))]
+        string UserName { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(4)))]
+        string Password { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(5)))]
+        int DeviceType { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(((int)(6)))]
+        int UID { get; }
+        
+        /// <summary>
         /// Each DispId must match the control's dispatch table, since late-bound callers find
         /// members by these numbers. The numbers run from 80 upward but skip some values further
         /// down, so a member can't be given the next free number by counting lines.

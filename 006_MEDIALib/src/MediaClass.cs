@@ -16,6 +16,14 @@ namespace MEDIALib
     public class MediaClass : _DMedia, Media, _DMediaEvents_Event
     {
         /// <summary>
+        /// Time of the frame on show and the state of the connection, read from the control. The
+        /// DispIds must be the same as in _DMedia.
+        /// </summary>
+        [DispId(1)]
+        public extern virtual int Timestamp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(2)]
+        public extern virtual int ConnectionStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        /// <summary>
         /// PreserveSig returns the native int result as it is, and a failure code does not become
         /// an exception. Callers must check the value.
         /// </summary>
@@ -110,5 +118,23 @@ namespace MEDIALib
         [DispId(37)]
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public extern virtual int DlgMouseWheel(int zDelta, int x, int y);
+        /// <summary>
+        /// The events of _DMediaEvents_Event; the runtime serves them through the event provider.
+        /// </summary>
+        public virtual extern event _DMediaEvents_OnMDTriggeredEventHandler OnMDTriggered;
+        public virtual extern event _DMediaEvents_OnReqFSOffEventHandler OnReqFSOff;
+        public virtual extern event _DMediaEvents_OnAVIConverterStopEventHandler OnAVIConverterStop;
+        public virtual extern event _DMediaEvents_OnLButtonDblClkEventHandler OnLButtonDblClk;
+        public virtual extern event _DMediaEvents_OnAudioPostErrorEventHandler OnAudioPostError;
+        public virtual extern event _DMediaEvents_OnEventTriggeredEventHandler OnEventTriggered;
+        public virtual extern event _DMediaEvents_OnDlgLButtonDownEventHandler OnDlgLButtonDown;
+        public virtual extern event _DMediaEvents_OnDlgLButtonUpEventHandler OnDlgLButtonUp;
+        public virtual extern event _DMediaEvents_OnDlgRButtonDownEventHandler OnDlgRButtonDown;
+        public virtual extern event _DMediaEvents_OnDlgMouseMoveEventHandler OnDlgMouseMove;
+        public virtual extern event _DMediaEvents_OnDlgMouseWheelEventHandler OnDlgMouseWheel;
+        public virtual extern event _DMediaEvents_OnLButtonDownEventHandler OnLButtonDown;
+        public virtual extern event _DMediaEvents_OnLButtonUpEventHandler OnLButtonUp;
+        public virtual extern event _DMediaEvents_OnRButtonDownEventHandler OnRButtonDown;
+        public virtual extern event _DMediaEvents_OnRButtonUpEventHandler OnRButtonUp;
     }
 }

@@ -14,6 +14,14 @@ namespace MEDIALib
     public interface _DMedia
     {
         /// <summary>
+        /// Properties of the control come before the methods and take DispIds below 14. These two
+        /// numbers are not read from the control's type library: check them against it.
+        /// </summary>
+        [DispId(1)]
+        int Timestamp { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        [DispId(2)]
+        int ConnectionStatus { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+        /// <summary>
         /// The argument count, order and types must match the native method for this DispId
         /// exactly, or the call fails at run time.
         /// </summary>
