@@ -420,7 +420,7 @@ Err_Grabar:
 		Me.Close()
 	End Sub
 
-    Private Sub Textbox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Textbox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus, TextBox2.GotFocus, TextBox3.GotFocus, TextBox4.GotFocus
         DirectCast(sender, TextBox).SelectAll()
     End Sub
 

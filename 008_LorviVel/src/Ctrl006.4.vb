@@ -187,6 +187,27 @@ Partial Friend Class Ctrl006
     Private Sub Command3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command3.Click
         Grabar_Datos()
     End Sub
+    ''' <summary>
+    ''' Enter moves to the box with the next number, which is also the next in TabIndex order, as in
+    ''' Ctrl004. TextBox50 has no successor; its own handler below sends Enter on to Command3.
+    ''' </summary>
+    Private Sub TextBox01_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TextBox01.KeyDown, TextBox02.KeyDown, TextBox03.KeyDown, TextBox04.KeyDown, TextBox05.KeyDown, TextBox06.KeyDown, TextBox07.KeyDown, TextBox08.KeyDown, TextBox09.KeyDown, TextBox10.KeyDown, TextBox11.KeyDown, TextBox12.KeyDown, TextBox13.KeyDown, TextBox14.KeyDown, TextBox15.KeyDown, TextBox16.KeyDown, TextBox17.KeyDown, TextBox18.KeyDown, TextBox19.KeyDown, TextBox20.KeyDown, TextBox21.KeyDown, TextBox22.KeyDown, TextBox23.KeyDown, TextBox24.KeyDown, TextBox25.KeyDown, TextBox26.KeyDown, TextBox27.KeyDown, TextBox28.KeyDown, TextBox29.KeyDown, TextBox30.KeyDown, TextBox31.KeyDown, TextBox32.KeyDown, TextBox33.KeyDown, TextBox34.KeyDown, TextBox35.KeyDown, TextBox36.KeyDown, TextBox37.KeyDown, TextBox38.KeyDown, TextBox39.KeyDown, TextBox40.KeyDown, TextBox41.KeyDown, TextBox42.KeyDown, TextBox43.KeyDown, TextBox44.KeyDown, TextBox45.KeyDown, TextBox46.KeyDown, TextBox47.KeyDown, TextBox48.KeyDown, TextBox49.KeyDown, TextBox50.KeyDown
+        If eventArgs.KeyCode = Keys.Return Then
+            For Each TB In Me.Controls
+                If TB.Name = Mid(CType(eventSender, Control).Name, 1, 7) & Format(Valor(Mid(CType(eventSender, Control).Name, 8, 2)) + 1, "00") Then
+                    TB.Focus()
+                    Exit For
+                End If
+            Next
+        End If
+    End Sub
+
+    Private Sub TextBox50_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TextBox50.KeyDown
+        If eventArgs.KeyCode = Keys.Return Then
+            Command3.Focus()
+        End If
+    End Sub
+
     Private Sub TextBox34_MaskInputRejected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MaskInputRejectedEventArgs) Handles TextBox34.MaskInputRejected
 
     End Sub

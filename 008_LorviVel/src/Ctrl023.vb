@@ -70,7 +70,7 @@ Friend Class Ctrl023
         Ctrl001.TimerchkIp.Enabled = valor2
     End Sub
 
-    Private Sub Textbox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Textbox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
         Dim SelectAll As System.Windows.Forms.TextBox = CType(sender, System.Windows.Forms.TextBox)
         SelectAll.SelectAll()
     End Sub

@@ -77,7 +77,7 @@ Partial Class Ctrl024
     End Sub
 
 
-    Private Sub Textbox1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Textbox1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
         Dim control As TextBox = sender
         control.SelectAll()
     End Sub

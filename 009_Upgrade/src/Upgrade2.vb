@@ -793,12 +793,12 @@ Rt_Error:
         My.Forms.Upgrade1.lblBoton2.Enabled = True
 
     End Sub
-    Private Sub TextBox1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBox1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         If e.KeyCode = Keys.Enter Then
             TextBox2.Focus()
         End If
     End Sub
-    Private Sub TextBox2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBox2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         If e.KeyCode = Keys.Enter Then
             Command1.Focus()
         End If
