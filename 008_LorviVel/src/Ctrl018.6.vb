@@ -45,6 +45,8 @@ Partial Class Ctrl018
         Panel3.Visible = False
         Panel1.Visible = False
         Me.ClientSize = New Size(DataGrid1.Left * 2 + DataGrid1.Width, Me.ClientSize.Height)
+        ' Barra is anchored on both sides, so the narrower form would shrink it: it keeps the grid's width.
+        Barra.Width = DataGrid1.Width
         panelConfig.Visible = False
         panelConfig.Top = Me.ClientSize.Height / 2 - panelConfig.Height / 2
         panelConfig.Left = Me.ClientSize.Width / 2 - panelConfig.Width / 2
