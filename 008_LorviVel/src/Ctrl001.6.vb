@@ -59,9 +59,11 @@ Partial Class Ctrl001
             .Columns.Item(1).Width = 130
             .Columns.Item(2).Width = 230
 
-            .Columns.Item(3).Width = 0
+            ' A width under MinimumWidth gives MinimumWidth in .NET but throws in Mono, so the
+            ' hidden columns take MinimumWidth itself.
+            .Columns.Item(3).Width = .Columns.Item(3).MinimumWidth
             .Columns.Item(3).Visible = False
-            .Columns.Item(4).Width = 0
+            .Columns.Item(4).Width = .Columns.Item(4).MinimumWidth
             .Columns.Item(4).Visible = False
 
             .RowHeadersVisible = False
