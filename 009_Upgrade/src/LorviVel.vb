@@ -224,10 +224,13 @@ Module LorviVel
 
     End Function
 
+    ''' <summary>
+    ''' Shows the error that the caller's handler caught, then returns to that handler. (A Resume
+    ''' here has no error of its own to resume and would throw "Resume without error".)
+    ''' </summary>
     Public Function Visualizar_Error(ByVal Texto) As String
 
         MsgBox(Err.Description & " " & Err.Number, Nothing, Texto)
-        Resume Next
 
     End Function
 
