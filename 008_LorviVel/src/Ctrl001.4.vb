@@ -629,8 +629,8 @@ Partial Friend Class Ctrl001
         '  Declare a class id.
         clsid = New Guid("DE88C160-FF2C-11D1-BB6F-00C04FAE22DA")
 
-        ' Create the DBEngine object.
-        wjet = Activator.CreateInstance(System.Type.GetTypeFromCLSID(clsid))
+        ' Create the DBEngine object through its ProgId, JRO.JetEngine, the class of this id.
+        wjet = CreateObject("JRO.JetEngine")
 
         WTEXT = "03"
         ' The name is ten digits, month through second, with no year. A run at the same month, day
