@@ -1,27 +1,17 @@
 Imports System.Data
-Imports System.Globalization
 Imports System.Reflection
-Imports System.Threading
 Imports Mono.Data.Sqlite
 
 ' LorviVel's own database code on the Jet stand-in (stubs/OleDb), each test in a fresh folder with
-' the shipped softsys.mdb and langsys.mdb, as the run folder has them, in the Spanish culture the
-' forms' dates are written for.
-<Collection("Carpeta de trabajo")>
+' the shipped softsys.mdb and langsys.mdb, as the run folder has them.
 Public Class JetTests
     Implements IDisposable
 
     Private ReadOnly Anterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly Cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
-    Private ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly Carpeta As String
 
     Public Sub New()
-        Dim Ejecutables As String = AppDomain.CurrentDomain.BaseDirectory
-        Directory.CreateDirectory(Carpeta)
-        File.Copy(Path.Combine(Ejecutables, "softsys.mdb"), Path.Combine(Carpeta, "softsys.mdb"))
-        File.Copy(Path.Combine(Ejecutables, "langsys.mdb"), Path.Combine(Carpeta, "langsys.mdb"))
-        Directory.SetCurrentDirectory(Carpeta)
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
+        Carpeta = Nueva_Carpeta()
         LorviVel.LorviVel.BASE_DATOS = "DatsysNet.mdb"
         LorviVel.LorviVel.Directorio_Trabajo = ""
         LorviVel.LorviVel.PARAMETRO_IDIOMA = 3
@@ -31,47 +21,9 @@ Public Class JetTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.SetCurrentDirectory(Anterior)
-        Thread.CurrentThread.CurrentCulture = Cultura
         SqliteConnection.ClearAllPools()
         Directory.Delete(Carpeta, True)
     End Sub
-
-    Private Shared Function Tabla(ByVal Archivo As String, ByVal Sql As String) As DataTable
-        Using Conexion As New SqliteConnection("Data Source=" & Archivo)
-            Conexion.Open()
-            Using Orden As New SqliteCommand(Sql, Conexion)
-                Dim Resultado As New DataTable
-                Resultado.Load(Orden.ExecuteReader())
-                Return Resultado
-            End Using
-        End Using
-    End Function
-
-    Private Shared Sub Ejecutar(ByVal Archivo As String, ByVal Sql As String)
-        Using Conexion As New SqliteConnection("Data Source=" & Archivo)
-            Conexion.Open()
-            Using Orden As New SqliteCommand(Sql, Conexion)
-                Orden.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Hallar(ByVal Formulario As Form, ByVal Nombre As String) As Control
-        Return Formulario.Controls.Find(Nombre, True).Single()
-    End Function
-
-    ' Answers each message box that opens, as the operator would.
-    Private Shared Function Responder(ByVal Respuesta As DialogResult) As System.Windows.Forms.Timer
-        Dim Reloj As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler Reloj.Tick,
-            Sub()
-                For Each Ventana As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.GetType().Name.Contains("MessageBox")).ToList()
-                    Ventana.DialogResult = Respuesta
-                Next
-            End Sub
-        Reloj.Start()
-        Return Reloj
-    End Function
 
     ' Crear_Bd makes every FTablas table with its columns and types and the FIndices keys, and a
     ' second Crear_Bd, as every start runs it, leaves the database as it is.
@@ -147,7 +99,7 @@ Public Class JetTests
             Application.DoEvents()
             DirectCast(Hallar(Borrar, "DateTimePicker1"), DateTimePicker).Value = New Date(2024, 3, 5)
             DirectCast(Hallar(Borrar, "DateTimePicker2"), DateTimePicker).Value = New Date(2024, 3, 6)
-            Using Operador = Responder(DialogResult.OK)
+            Using Operador As New Conductor()
                 DirectCast(Hallar(Borrar, "Command3"), Button).PerformClick()
             End Using
         End Using
@@ -181,7 +133,7 @@ Public Class JetTests
         LorviVel.LorviVel.Crear_Usuario_Defecto()
         Ejecutar("DatsysNet.mdb", "Insert into FTag (xTag, xName) values (12, 'José')")
         Using Principal As New LorviVel.Ctrl001
-            Using Operador = Responder(DialogResult.Yes)
+            Using Operador As New Conductor() With {.Respuesta = DialogResult.Yes}
                 GetType(LorviVel.Ctrl001).GetMethod("Reparar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Principal, Nothing)
             End Using
         End Using
