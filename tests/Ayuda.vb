@@ -1,5 +1,6 @@
 Imports System.Data
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports Mono.Data.Sqlite
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -13,12 +14,23 @@ Friend Module Ayuda
 
     Public ReadOnly Carpeta_Run As String = Path.GetDirectoryName(GetType(Ayuda).Assembly.Location)
 
-    ''' <summary>A new empty working folder with softsys.mdb, langsys.mdb and C:\LANRAREX\Temp.</summary>
+    <DllImport("libc")>
+    Private Function symlink(ByVal Destino As String, ByVal Nombre As String) As Integer
+    End Function
+
+    ''' <summary>
+    ''' A new empty working folder, made current, with what the run folder holds beside the
+    ''' programs: softsys.mdb, langsys.mdb, C:\LANRAREX\Temp and the font of C:\windows\fonts (linked;
+    ''' libc's symlink, since MONO_IOMAP would map the backslashes of the font's plain name).
+    ''' </summary>
     Public Function Nueva_Carpeta() As String
         Dim Carpeta As String = Path.Combine(Path.GetTempPath(), "lv-" & Guid.NewGuid().ToString("N").Substring(0, 10))
         Directory.CreateDirectory(Path.Combine(Carpeta, "C:", "LANRAREX", "Temp"))
         For Each Nombre As String In {"softsys.mdb", "langsys.mdb"}
             File.Copy(Path.Combine(Carpeta_Run, Nombre), Path.Combine(Carpeta, Nombre))
+        Next
+        For Each Nombre As String In {"C:/windows", "C:\windows\fonts\arial.ttf"}
+            symlink(Carpeta_Run & "/" & Nombre, Carpeta & "/" & Nombre)
         Next
         Directory.SetCurrentDirectory(Carpeta)
         Return Carpeta

@@ -168,6 +168,18 @@ INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl005', 'La
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'Prf', '', 'Perfiles');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl053', 'Ctrl053', '', 'Antipassback');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl042', 'Label2(1)', '', 'Relé');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl040', 'label2', '', 'Zona 1:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl040', 'label3', '', 'Zona 2:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl040', 'label4', '', 'Zona 3:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl040', 'label5', '', 'Zona 4:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label1', '', 'Plan 1');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label2', '', 'Plan 2');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label3', '', 'Plan 3');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label4', '', 'Plan 4');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label8', '', 'Activación');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label9', '', 'Desactivación');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label10', '', 'Puerta:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label11', '', 'Entrada:');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Archivos', 1, 'Tablas de la base de datos reconstruidas.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 1, '¿Desea reparar y compactar la base de datos?');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 3, 'Base de datos reparada.');

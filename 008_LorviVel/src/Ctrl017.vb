@@ -96,11 +96,12 @@ Friend Class Ctrl017
         Dim Fecha As DateTime
         Fecha = Now()
 
-        DateTimePicker3.Text = Fecha
+        ' Dates go in through Value: Mono's Text setter reads only the picker's own format.
+        DateTimePicker3.Value = Fecha
         DateTimePicker2.Text = "00:00:00"
 
         Fecha = DateAdd("m", -1, Fecha)
-        DateTimePicker1.Text = Fecha
+        DateTimePicker1.Value = Fecha
         DateTimePicker4.Text = "23:59:59"
 
         PanelImprimir.Visible = False

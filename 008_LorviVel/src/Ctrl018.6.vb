@@ -59,9 +59,9 @@ Partial Class Ctrl018
 
         ' Default range: from one month before today at 00:00:00 to today at 23:59:59.
         Dim aux As Date = Now
-        DateTimePicker3.Text = aux
+        DateTimePicker3.Value = aux
         DateTimePicker2.Text = "00:00:00"
-        DateTimePicker1.Text = DateAdd("m", -1, aux)
+        DateTimePicker1.Value = DateAdd("m", -1, aux)
         DateTimePicker4.Text = "23:59:59"
 
         ' Year 2000 marks a site with no movement seen yet; the refresh asks only for sites seen.

@@ -99,11 +99,12 @@ Partial Friend Class Ctrl020
 
         ' Default range: from one month before today at 00:00:00 to today at 23:59:59.
         aux = Now
-        DateTimePicker3.Text = aux
+        ' Dates go in through Value: Mono's Text setter reads only the picker's own format.
+        DateTimePicker3.Value = aux
         DateTimePicker2.Text = "00:00:00"
 
         aux = DateAdd("m", -1, aux)
-        DateTimePicker1.Text = aux
+        DateTimePicker1.Value = aux
         DateTimePicker4.Text = "23:59:59"
 
         PanelImprimir.Visible = False

@@ -34,8 +34,9 @@ Friend Class Ctrl022
 		Barra1.Visible = False
 		' Both pickers start on 1 January of the current year, so the default range is that single
 		' day.
-		DateTimePicker1.Text = "01/01/" & Year(Now)
-		DateTimePicker2.Text = "01/01/" & Year(Now)
+		' (Through Value: Mono's Text setter reads only the picker's own format.)
+		DateTimePicker1.Value = CDate("01/01/" & Year(Now))
+		DateTimePicker2.Value = CDate("01/01/" & Year(Now))
 	End Sub
 
 	Private Sub Borrar_Movimientos()

@@ -43,8 +43,9 @@ Partial Friend Class Ctrl058
 
         Barra1.Visible = False
 
-        DateTimePicker1.Text = "01/01/" & Year(Now)
-        DateTimePicker2.Text = "01/01/" & Year(Now)
+        ' Through Value: Mono's Text setter reads only the picker's own format.
+        DateTimePicker1.Value = CDate("01/01/" & Year(Now))
+        DateTimePicker2.Value = CDate("01/01/" & Year(Now))
 
     End Sub
 #End Region
