@@ -14,7 +14,7 @@ Friend Class CentralSimulada
     Private ReadOnly Proceso As Process
 
     Public Sub New(Optional ByVal Codigo_Sitio As String = CODIGO_SITIO, Optional ByVal Codigo_Central As String = CODIGO_CENTRAL)
-        Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Panel.exe") & " 0 " & CODIGO_SITIO & " " & CODIGO_CENTRAL & " 0") With {
+        Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Panel.exe") & " 0 " & CentralSimulada.CODIGO_SITIO & " " & CentralSimulada.CODIGO_CENTRAL & " 0") With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Proceso = Process.Start(Inicio)
         Puerto = CInt(Proceso.StandardOutput.ReadLine().Split(":"c)(1))

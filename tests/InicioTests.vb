@@ -8,10 +8,11 @@ Public Class InicioTests
 
     ''' <summary>
     ''' Shows the main window, answering the start's dialogs: the default installation, then the
-    ''' code given. Runs inside En_Proceso: Ctrl001_Load reads the command line.
+    ''' code given. Runs inside En_Proceso: Ctrl001_Load reads the command line. The window is the
+    ''' default instance (My.Forms.Ctrl001), which the panel jobs reach as Ctrl001.
     ''' </summary>
     Friend Shared Function Arrancar(ByVal Codigo As String) As Ctrl001
-        Dim Principal As New Ctrl001
+        Dim Principal As Ctrl001 = LorviVel.My.MyProject.Forms.Ctrl001
         Using Guia As New Conductor(Function(F)
                                         If TypeOf F Is Ctrl046 Then CType(F, Ctrl046).cmdOk.PerformClick() : Return True
                                         If TypeOf F Is Ctrl002 Then

@@ -180,6 +180,9 @@ INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'la
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label9', '', 'Desactivación');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label10', '', 'Puerta:');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label11', '', 'Entrada:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl053', 'label2(0)', '', 'Tarjeta:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl042', 'label2(0)', '', 'Puerta:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl050', 'label1(0)', '', 'Foto:');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Archivos', 1, 'Tablas de la base de datos reconstruidas.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 1, '¿Desea reparar y compactar la base de datos?');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 3, 'Base de datos reparada.');
@@ -239,8 +242,8 @@ INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 502, 'AC
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 503, 'ACCESO PROHIBIDO');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 504, 'ACCESO UNIVERSAL');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 505, 'Activar Acceso Normal');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 506, 'Activar Acceso Universal');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 507, 'Activar Acceso Prohibido');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 506, 'Activar Acceso Prohibido');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 507, 'Activar Acceso Universal');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 508, 'Planes de evacuación');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 509, 'Estado de las centrales');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl002', 1, 'Contraseña incorrecta.');

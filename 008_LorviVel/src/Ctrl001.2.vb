@@ -235,7 +235,8 @@ Partial Friend Class Ctrl001
         mnutvw1.Visible = False
         Tvw1.Left = 4
         Usuario = ""
-        BASE_DATOS = "WelneraNet.mdb"
+        ' The database of the default installation, which Ctrl046 names DatsysNet.mdb.
+        BASE_DATOS = "DatsysNet.mdb"
 
         Iniciar_BD()
         Crear_Bd()
@@ -251,7 +252,7 @@ Partial Friend Class Ctrl001
             IMPOREXPOR_AUTOMATICA = True
             ' The first character selects the mode: "E" exports and "I" imports. The text up to a
             ' "-" is the company code, and the text after it is the site code. For example,
-            ' "EABC-7" gives type "E", code "ABC" and database "Jalnotor+Data_7\WelneraNet.mdb".
+            ' "EABC-7" gives type "E", code "ABC" and database "Jalnotor+Data_7\DatsysNet.mdb".
             TIPO_IMPOREXPOR_AUTOMATICA = Mid(Command(), 1, 1)
             If Len(Command()) > 1 Then
                 COD_IMPOREXPOR_AUTOMATICA = Mid(Command(), 2, Len(Command()))
@@ -270,7 +271,7 @@ Partial Friend Class Ctrl001
 
             If InStr(Command(), "-") > 0 Then
                 Codigo_Site = Mid(Command(), InStr(Command(), "-") + 1, Len(Command()))
-                BASE_DATOS = "Jalnotor+Data_" & Codigo_Site & "\WelneraNet.mdb"
+                BASE_DATOS = "Jalnotor+Data_" & Codigo_Site & "\DatsysNet.mdb"
 
                 Dim Longitud As Double
                 Longitud = 0
