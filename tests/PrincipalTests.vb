@@ -162,28 +162,41 @@ Public Class PrincipalTests
     Private Const HORARIO_1 As String = "xHourI1 = 830, xHourF1 = 1345, xHourI2 = 1500, xHourF2 = 1900, xDayOk = '1111100'"
     ''' <summary>The same schedule as the panel holds it: bytes 0-8 of block 0.</summary>
     Private Shared ReadOnly BLOQUE_HORARIO_1 As Integer() = {&HF8, &H8, &H30, &H13, &H45, &H15, 0, &H19, 0}
+    ''' <summary>Card 1: its code (block 152, bytes 0-3), relay flags 10 and group 5 (block 340, byte 0).</summary>
+    Private Shared ReadOnly TARJETA_1 As Integer() = {&HA1, &HB2, &HC3, &HD4, &H85}
+
+    ''' <summary>The first bytes of a panel block, read as the program reads them.</summary>
+    Private Shared Function Bytes_Central(ByVal Numero As Integer, ByVal Cuantos As Integer) As IEnumerable(Of Integer)
+        Dim Bloque As String = ""
+        Leer_Bloque(1, Numero, Bloque)
+        Return Bloque.Take(Cuantos).Select(Function(C) Asc(C)).ToList()
+    End Function
 
     <Fact>
     Public Sub Export_MCE_writes_the_database_to_the_panels()
         Preparar_Base()
         Ejecutar(BASE_DATOS, "Update FHour set " & HORARIO_1 & " where xSite = 1 and xHour like 'H01%'")
+        Ejecutar(BASE_DATOS, "Insert into FTag (xTag, xName, xId, xGroups, xActiveRelay) values (1, 'Ana', 'A1B2C3D4', 5, '10')")
         Using Central As New CentralSimulada
             En_Proceso("Tests.PrincipalTests.Exportar", 300)
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Opens the form as Lanzador does and presses Accept after the driver's tick: the driver
+    ''' doesn't tick again inside its own tick, where the closing message box would wait.
+    ''' </summary>
     Public Shared Sub Exportar()
         Using Guia As New Conductor(Function(F)
-                                        If TypeOf F Is Ctrl011 Then CType(F, Ctrl011).Command1.PerformClick()
+                                        If TypeOf F Is Ctrl011 Then F.BeginInvoke(New Action(AddressOf CType(F, Ctrl011).Command1.PerformClick))
                                         Return TypeOf F Is Ctrl011
                                     End Function)
             Dim Principal As Ctrl001 = Conectar(Guia)
             Dim Exportacion As New Ctrl011
             Exportacion.ShowDialog()
             Assert.Equal({Mensaje("Ctrl011", 18)}, Guia.Mensajes)
-            Dim Bloque As String = ""
-            Leer_Bloque(1, 0, Bloque)
-            Assert.Equal(BLOQUE_HORARIO_1, Bloque.Take(9).Select(Function(C) Asc(C)))
+            Assert.Equal(BLOQUE_HORARIO_1, Bytes_Central(0, 9))
+            Assert.Equal(TARJETA_1, Bytes_Central(152, 4).Concat(Bytes_Central(340, 1)))
             Principal.Close()
         End Using
     End Sub
@@ -193,14 +206,17 @@ Public Class PrincipalTests
         Preparar_Base()
         Using Central As New CentralSimulada
             Grabar(0, String.Concat(BLOQUE_HORARIO_1.Select(Function(B) Chr(B))) & New String(Chr(0), 55))
+            Grabar(152, String.Concat(TARJETA_1.Take(4).Select(Function(B) Chr(B))) & New String(Chr(0), 60))
+            Grabar(340, Chr(TARJETA_1(4)) & New String(Chr(0), 63))
             En_Proceso("Tests.PrincipalTests.Importar", 300)
         End Using
+        Assert.Equal({"A1B2C3D4", "5", "10"}, Tabla(BASE_DATOS, "Select xId, xGroups, xActiveRelay from FTag where xTag = 1").Rows(0).ItemArray.Select(Function(V) Trim(CStr(V))))
         Assert.Equal({830.0, 1345.0, 1500.0, 1900.0}, Tabla(BASE_DATOS, "Select xHourI1, xHourF1, xHourI2, xHourF2 from FHour where xSite = 1 and xHour like 'H01%'").Rows(0).ItemArray)
     End Sub
 
     Public Shared Sub Importar()
         Using Guia As New Conductor(Function(F)
-                                        If TypeOf F Is Ctrl021 Then CType(F, Ctrl021).Command1.PerformClick()
+                                        If TypeOf F Is Ctrl021 Then F.BeginInvoke(New Action(AddressOf CType(F, Ctrl021).Command1.PerformClick))
                                         Return TypeOf F Is Ctrl021
                                     End Function)
             Dim Principal As Ctrl001 = Conectar(Guia)
@@ -214,13 +230,13 @@ Public Class PrincipalTests
     <Fact>
     Public Sub Unattended_E_exports_to_the_panels_and_I_imports_from_them()
         Preparar_Base()
+        ' The folder of an installation already started once, which made Log (the movements' trace).
+        Directory.CreateDirectory("Log")
         Ejecutar(BASE_DATOS, "Update FHour set " & HORARIO_1 & " where xSite = 1 and xHour like 'H01%'")
         Using Central As New CentralSimulada
             Desatendido("E" & CentralSimulada.CODIGO_SITIO)
             SW_CONECTADO = True
-            Dim Bloque As String = ""
-            Leer_Bloque(1, 0, Bloque)
-            Assert.Equal(BLOQUE_HORARIO_1, Bloque.Take(9).Select(Function(C) Asc(C)))
+            Assert.Equal(BLOQUE_HORARIO_1, Bytes_Central(0, 9))
             Grabar(512, Registro(Today.AddHours(9), 0, 7, 1) & New String(Chr(&HFA), 57))
             Ejecutar(BASE_DATOS, "Update FHour set xHourI1 = 0 where xSite = 1")
             Desatendido("I" & CentralSimulada.CODIGO_SITIO)
