@@ -250,7 +250,9 @@ Public Class PrincipalTests
         Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "LorviVel.exe") & " " & Linea) With {.UseShellExecute = False}
         Inicio.EnvironmentVariables("MONO_IOMAP") = "all"
         Using P As Process = Process.Start(Inicio)
-            Assert.True(P.WaitForExit(300000), Linea)
+            Dim Terminado As Boolean = P.WaitForExit(300000)
+            If Not Terminado Then P.Kill()
+            Assert.True(Terminado, Linea)
         End Using
     End Sub
 
