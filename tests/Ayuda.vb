@@ -75,6 +75,9 @@ Friend Module Ayuda
     ''' printed unless it ran to its end.
     ''' </summary>
     Public Sub En_Proceso(ByVal Metodo As String, Optional ByVal Segundos As Integer = 120)
+        ' Xvfb resets, refusing connections for a moment, whenever its last client leaves: this
+        ' process stays a client (opening the display once), so one child's exit can't fail the next.
+        Dim Pantalla As Screen = Screen.PrimaryScreen
         Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Arranque.exe")) With {
             .WorkingDirectory = Directory.GetCurrentDirectory(), .UseShellExecute = False,
             .RedirectStandardOutput = True, .RedirectStandardError = True}
