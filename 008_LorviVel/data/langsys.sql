@@ -180,6 +180,8 @@ INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'la
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label9', '', 'Desactivación');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label10', '', 'Puerta:');
 INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl068', 'label11', '', 'Entrada:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl078', 'label2(1)', '', 'Dispositivo:');
+INSERT INTO FIdiomas (Formulario, Control, Nodo, Espanol) VALUES ('Ctrl078', 'label2(2)', '', 'Dispositivo:');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Archivos', 1, 'Tablas de la base de datos reconstruidas.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 1, '¿Desea reparar y compactar la base de datos?');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl001', 3, 'Base de datos reparada.');
