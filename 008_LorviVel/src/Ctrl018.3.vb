@@ -43,6 +43,8 @@ Partial Class Ctrl018
                     PictureBox1.Load(Trim(Validar(FTag.Tables(0).Rows(0).Item("xPhoto"))))
                 End If
                 Panel1.Visible = True
+                ' Mono maps a panel shown again below the grid: it is raised above it.
+                Panel1.BringToFront()
                 Db.Close()
             End If
             If DataGrid1.CurrentCellAddress.X = 9 Then
