@@ -474,8 +474,8 @@ INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 3, 'Usua
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 4, 'Error al importar los usuarios.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 5, 'Error después de');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 6, 'registros.');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 101, 'El archivo no existe.');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 102, 'El archivo está vacío.');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 101, 'Línea con formato incorrecto: se esperan 4 campos entre comillas ("tag","nombre","id","grupo").');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl059', 102, 'Línea con formato incorrecto: se esperan 5 campos entre comillas ("tag","nombre","id","grupo","matrícula").');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl063', 1, 'Listado de centrales');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl063', 6, 'Página');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Ctrl063', 21, 'Central');
