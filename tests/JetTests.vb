@@ -88,23 +88,35 @@ Public Class JetTests
     End Sub
 
     ' MUB: Ctrl022 deletes the movements of the chosen days, row by row through the command
-    ' builder's DELETE, and keeps the others.
+    ' builder's DELETE, and keeps the others; once none is left, the sites' read pointers and the
+    ' movement counter (FConfig 2) go back to 0.
     <Fact>
     Public Sub Ctrl022_deletes_the_movements_of_the_chosen_days()
+        Ejecutar("DatsysNet.mdb", "Insert into FSites (xSite, xPointer) values (1, 5)")
+        Ejecutar("DatsysNet.mdb", "Insert into FConfig (xCode, xVal1) values (2, 9)")
         For Each Fecha As String In {"2024-03-04 23:59:59", "2024-03-05 08:00:00", "2024-03-06 19:30:00", "2024-03-07 00:00:00"}
             Ejecutar("DatsysNet.mdb", "Insert into FMvtos (xSite, xDate, xTag, xDoor, xLine, xType) values (1, '" & Fecha & "', 7, 1, 1, 0)")
         Next
-        Using Borrar As New LorviVel.Ctrl022
-            Borrar.Show()
-            Application.DoEvents()
-            DirectCast(Hallar(Borrar, "DateTimePicker1"), DateTimePicker).Value = New Date(2024, 3, 5)
-            DirectCast(Hallar(Borrar, "DateTimePicker2"), DateTimePicker).Value = New Date(2024, 3, 6)
-            Using Operador As New Conductor()
-                DirectCast(Hallar(Borrar, "Command3"), Button).PerformClick()
-            End Using
-        End Using
+        Dim Borrar_Entre = Sub(Desde As Date, Hasta As Date)
+                               Using Borrar As New LorviVel.Ctrl022
+                                   Borrar.Show()
+                                   Application.DoEvents()
+                                   DirectCast(Hallar(Borrar, "DateTimePicker1"), DateTimePicker).Value = Desde
+                                   DirectCast(Hallar(Borrar, "DateTimePicker2"), DateTimePicker).Value = Hasta
+                                   Using Operador As New Conductor()
+                                       DirectCast(Hallar(Borrar, "Command3"), Button).PerformClick()
+                                   End Using
+                               End Using
+                           End Sub
+        Dim Puntero = Function() CDbl(Tabla("DatsysNet.mdb", "Select xPointer from FSites").Rows(0)!xPointer)
+        Borrar_Entre(New Date(2024, 3, 5), New Date(2024, 3, 6))
         Dim Quedan = Tabla("DatsysNet.mdb", "Select xDate from FMvtos order by xDate").Rows.Cast(Of DataRow)().Select(Function(r) CDate(r!xDate))
         Assert.Equal({New Date(2024, 3, 4, 23, 59, 59), New Date(2024, 3, 7)}, Quedan)
+        Assert.Equal(5.0, Puntero())
+        Borrar_Entre(New Date(2024, 3, 1), New Date(2024, 3, 31))
+        Assert.Equal(0, Tabla("DatsysNet.mdb", "Select * from FMvtos").Rows.Count)
+        Assert.Equal(0.0, Puntero())
+        Assert.Equal(0.0, CDbl(Tabla("DatsysNet.mdb", "Select xVal1 from FConfig where xCode = 2").Rows(0)!xVal1))
     End Sub
 
     ' MUF: Ctrl041 lists the operator log-ins of the current month, a #date# range on FAccess.
