@@ -82,9 +82,9 @@ Friend Module Ayuda
         Inicio.EnvironmentVariables("MONO_IOMAP") = "all"
         Using P As Process = Process.Start(Inicio)
             Dim Errores As Threading.Tasks.Task(Of String) = P.StandardError.ReadToEndAsync()
-            Dim Salida As String = P.StandardOutput.ReadToEnd()
+            Dim Salida As Threading.Tasks.Task(Of String) = P.StandardOutput.ReadToEndAsync()
             If Not P.WaitForExit(Segundos * 1000) Then P.Kill()
-            Assert.True(Salida.Contains("OK"), Metodo & ":" & vbLf & Salida & Errores.Result)
+            Assert.True(Salida.Result.Contains("OK"), Metodo & ":" & vbLf & Salida.Result & Errores.Result)
         End Using
     End Sub
 
@@ -153,8 +153,13 @@ Friend Class Conductor
             If Texto IsNot Nothing Then
                 Mensajes.Add(CStr(Texto.GetValue(F)))
                 F.DialogResult = Respuesta
-            ElseIf Paso Is Nothing OrElse Not Paso(F) Then
+            ElseIf Paso Is Nothing Then
                 Atendidos.Remove(F)
+            Else
+                ' Posted, not called: Mono doesn't tick a timer again while its Tick runs, so a
+                ' dialog that Paso opens would wait for an answer that never came.
+                Dim Formulario As Form = F
+                F.BeginInvoke(New MethodInvoker(Sub() If Not Paso(Formulario) Then Atendidos.Remove(Formulario)))
             End If
         Next
     End Sub
