@@ -50,4 +50,39 @@ Public Class InicioTests
         Principal.Close()
     End Sub
 
+    ' Ctrl046 creates an installation by copying the database (its name typed in the InputBox); the
+    ' next start lists it, and choosing it opens its own database, which holds its name.
+    <Fact>
+    Public Sub An_installation_created_in_Ctrl046_is_listed_chosen_and_opened()
+        Preparar_Base()
+        En_Proceso("Tests.InicioTests.Instalacion_Nueva")
+        Assert.Equal("Norte", CStr(Tabla("Jalnotor+Data_Norte/DatsysNet.mdb", "Select xText1 from FConfig where xCode = 3").Rows(0)!xText1).Trim())
+    End Sub
+
+    Public Shared Sub Instalacion_Nueva()
+        Dim Principal As New Ctrl001
+        Using Guia As New Conductor(Function(F)
+                                        If TypeOf F Is Ctrl046 Then
+                                            Dim Eleccion As Ctrl046 = CType(F, Ctrl046)
+                                            If Not Directory.Exists("Jalnotor+Data_Norte") Then Eleccion.Command1.PerformClick() : Return False
+                                            Eleccion.DataGrid1.CurrentCell = Eleccion.DataGrid1.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(0).Value) = "Norte").Cells(0)
+                                            Eleccion.cmdOk.PerformClick()
+                                        ElseIf TypeOf F Is Ctrl002 Then
+                                            CType(F, Ctrl002).txtPassword.Text = "000"
+                                            CType(F, Ctrl002).cmdOK.PerformClick()
+                                        ElseIf F.Controls.OfType(Of TextBox).Count = 1 And F.AcceptButton IsNot Nothing Then
+                                            F.Controls.OfType(Of TextBox).First().Text = "Norte"
+                                            CType(F.AcceptButton, Button).PerformClick()
+                                        Else
+                                            Return False
+                                        End If
+                                        Return True
+                                    End Function)
+            Principal.Show()
+        End Using
+        Assert.Equal("Jalnotor+Data_Norte\DatsysNet.mdb", LorviVel.LorviVel.BASE_DATOS)
+        Assert.Equal("Norte", LorviVel.LorviVel.Nombre_Empresa)
+        Principal.Close()
+    End Sub
+
 End Class
