@@ -37,7 +37,7 @@ Partial Class Ctrl002
         '_lblLabels_1
         '
         Me._lblLabels_1.BackColor = System.Drawing.Color.Transparent
-        Me._lblLabels_1.Location = New System.Drawing.Point(24, 31)
+        Me._lblLabels_1.Location = New System.Drawing.Point(24, 23)
         Me._lblLabels_1.Name = "_lblLabels_1"
         Me._lblLabels_1.Size = New System.Drawing.Size(110, 17)
         Me._lblLabels_1.TabIndex = 3
@@ -45,7 +45,7 @@ Partial Class Ctrl002
         '
         'txtPassword
         '
-        Me.txtPassword.Location = New System.Drawing.Point(140, 28)
+        Me.txtPassword.Location = New System.Drawing.Point(140, 20)
         Me.txtPassword.MaxLength = 15
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.PasswordChar = ChrW(42)
@@ -56,7 +56,7 @@ Partial Class Ctrl002
         '
         Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.cmdOK.FlatStyle = System.Windows.Forms.FlatStyle.Popup
-        Me.cmdOK.Location = New System.Drawing.Point(100, 70)
+        Me.cmdOK.Location = New System.Drawing.Point(100, 60)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(80, 26)
         Me.cmdOK.TabIndex = 1
@@ -68,7 +68,7 @@ Partial Class Ctrl002
         Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.FlatStyle = System.Windows.Forms.FlatStyle.Popup
-        Me.cmdCancel.Location = New System.Drawing.Point(190, 70)
+        Me.cmdCancel.Location = New System.Drawing.Point(190, 60)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 26)
         Me.cmdCancel.TabIndex = 2
@@ -81,7 +81,7 @@ Partial Class Ctrl002
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.Color.LightSteelBlue
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(296, 112)
+        Me.ClientSize = New System.Drawing.Size(296, 100)
         Me.ControlBox = False
         Me.Controls.Add(Me._lblLabels_1)
         Me.Controls.Add(Me.txtPassword)
