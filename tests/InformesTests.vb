@@ -2,7 +2,8 @@ Imports System.Text
 Imports iTextSharp.text.pdf
 
 ''' <summary>
-''' The reports of the menu (Ctrl001.Lanzador opens each form with ShowDialog): each test fills
+''' The reports of the menu (Ctrl001.Lanzador opens each form with ShowDialog; MTR's viewer, which
+''' it shows modeless, is shown modal here only to wait for it): each test fills
 ''' the tables the report reads (rows written with Ejecutar: the program's editors would be a long
 ''' path to the same rows), sets the form's filter, exports once to each item of its type combo
 ''' (PDF, .xls, .txt) and reads the files written under C:\LANRAREX\Temp. Each runs in a process of
@@ -217,9 +218,9 @@ Public Class InformesTests
     ''' <summary>
     ''' Shows the report form as Lanzador does; once shown, for each item of the type combo, Filtro
     ''' sets the filter (and opens the export panel where there is one), the item is chosen and the
-    ''' accept button pressed (a message box saying the written file
-    ''' could not be opened, as no viewer is here, is answered). Then each file in C:\LANRAREX\Temp
-    ''' (one per type) must hold every text of Dentro and none of Fuera.
+    ''' accept button pressed (the message box saying that the written file could not be opened, as
+    ''' no viewer is here, is answered). Then each file in C:\LANRAREX\Temp (one per type) must hold
+    ''' every text of Dentro and none of Fuera.
     ''' </summary>
     Private Shared Sub Exportar(ByVal Informe As Form, ByVal Filtro As Action(Of Form), ByVal Dentro As String(), ByVal Fuera As String(),
                                 Optional ByVal Tipos As String = "ComboBox1", Optional ByVal Boton As String = "Command1")
