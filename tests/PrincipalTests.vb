@@ -38,7 +38,7 @@ Public Class PrincipalTests
         Assert.Equal({"25 3 1", "40 4 2"}, Filas.Rows.Cast(Of DataRow).Select(Function(F) F(1) & " " & F(2) & " " & F(3)))
         Assert.Equal(Manana, CDate(Filas.Rows(0)(0)))
         Assert.Equal(2.0, Tabla(BASE_DATOS, "Select xPointer from FSites where xSite = 1").Rows(0)(0))
-        Assert.Equal({"Tag=Tarjeta: 25", "Tag=Tarjeta: 40"}, Directory.GetFiles("Mvtos", "*.Jalnotor").OrderBy(Function(F) F).
+        Assert.Equal({"Tag=Tag: 25", "Tag=Tag: 40"}, Directory.GetFiles("Mvtos", "*.Jalnotor").OrderBy(Function(F) F).
             Select(Function(F) File.ReadAllLines(F).Single(Function(L) L.StartsWith("Tag="))))
     End Sub
 
@@ -182,13 +182,10 @@ Public Class PrincipalTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Opens the form as Lanzador does and presses Accept after the driver's tick: the driver
-    ''' doesn't tick again inside its own tick, where the closing message box would wait.
-    ''' </summary>
+    ''' <summary>Opens the form as Lanzador does and presses Accept.</summary>
     Public Shared Sub Exportar()
         Using Guia As New Conductor(Function(F)
-                                        If TypeOf F Is Ctrl011 Then F.BeginInvoke(New Action(AddressOf CType(F, Ctrl011).Command1.PerformClick))
+                                        If TypeOf F Is Ctrl011 Then CType(F, Ctrl011).Command1.PerformClick()
                                         Return TypeOf F Is Ctrl011
                                     End Function)
             Dim Principal As Ctrl001 = Conectar(Guia)
@@ -216,7 +213,7 @@ Public Class PrincipalTests
 
     Public Shared Sub Importar()
         Using Guia As New Conductor(Function(F)
-                                        If TypeOf F Is Ctrl021 Then F.BeginInvoke(New Action(AddressOf CType(F, Ctrl021).Command1.PerformClick))
+                                        If TypeOf F Is Ctrl021 Then CType(F, Ctrl021).Command1.PerformClick()
                                         Return TypeOf F Is Ctrl021
                                     End Function)
             Dim Principal As Ctrl001 = Conectar(Guia)
@@ -245,8 +242,12 @@ Public Class PrincipalTests
         Assert.Equal(7.0, Tabla(BASE_DATOS, "Select xTag from FMvtos").Rows.Cast(Of DataRow).Single()(0))
     End Sub
 
-    ''' <summary>Runs LorviVel.exe with that command line in the current folder, until it ends.</summary>
+    ''' <summary>
+    ''' Runs LorviVel.exe with that command line in the current folder, until it ends (this process
+    ''' holds the display open, as En_Proceso does, so that Xvfb doesn't reset between the runs).
+    ''' </summary>
     Private Shared Sub Desatendido(ByVal Linea As String)
+        Dim Pantalla As Screen = Screen.PrimaryScreen
         Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "LorviVel.exe") & " " & Linea) With {.UseShellExecute = False}
         Inicio.EnvironmentVariables("MONO_IOMAP") = "all"
         Using P As Process = Process.Start(Inicio)
