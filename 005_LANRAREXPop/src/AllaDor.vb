@@ -77,6 +77,8 @@ Public Class AllaDor
         Dim Traza As Boolean
         Traza = False
 
+        ' Audio.Play raises at once for a missing sound file on Windows (On Error Resume Next skips it);
+        ' Mono's raises on a pool thread and ends the program, so each Play asks whether the file exists.
         ' ¿Hay pendientes?
         c = ".\Full.wav"
         Fichero = Dir(".\Mvtos\*.Jalnotor", vbNormal)   ' Recupera la primera entrada.
@@ -90,7 +92,7 @@ Public Class AllaDor
                 Kill(".\Mvtos\" & Fichero)
                 If Traza = False Then
                     Traza = True
-                    My.Computer.Audio.Play(c, AudioPlayMode.Background)
+                    If System.IO.File.Exists(c) Then My.Computer.Audio.Play(c, AudioPlayMode.Background)
                     AllaDor2.Esperar(1)
                 End If
             End If
@@ -206,10 +208,10 @@ Public Class AllaDor
                 ' refused.
                 If AllaDor2.Valor(DAcceso) = 0 Then
                     Me.BackColor = ModeloVerde.BackColor
-                    My.Computer.Audio.Play(wav, AudioPlayMode.Background)
+                    If System.IO.File.Exists(wav) Then My.Computer.Audio.Play(wav, AudioPlayMode.Background)
                 Else
                     Me.BackColor = ModeloRojo.BackColor
-                    My.Computer.Audio.Play(wavbad, AudioPlayMode.Background)
+                    If System.IO.File.Exists(wavbad) Then My.Computer.Audio.Play(wavbad, AudioPlayMode.Background)
                 End If
 
                 lblDato1.Visible = True : lblDato2.Visible = True : lblDato3.Visible = True : lblDato4.Visible = True : lblDato5.Visible = True : lblDato6.Visible = True : lblDato7.Visible = True : lblDato8.Visible = True
@@ -329,7 +331,9 @@ Public Class AllaDor
             ' Every processed event, shown or not, ends up archived in Mvtos\Cop and removed from
             ' Mvtos. On Error Resume Next lets the run go on when MkDir raises because the folder
             ' already exists.
-            MkDir("Mvtos\Cop")
+            ' Mono's MkDir takes the backslash as part of the name even under MONO_IOMAP: the folder is
+            ' named through Path.Combine, which gives "Mvtos\Cop" on Windows.
+            MkDir(System.IO.Path.Combine("Mvtos", "Cop"))
             FileCopy(".\Mvtos\" & Fichero, ".\Mvtos\Cop\" & Fichero)
             Kill(".\Mvtos\" & Fichero)
             Iniciar_Campos()

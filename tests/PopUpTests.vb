@@ -1,0 +1,91 @@
+Imports System.Drawing
+Imports LANRAREXPop
+
+''' <summary>
+''' LOG-EV1Pop (JOBS P1): the event files that LorviVel's Leer_Movimientos writes into Mvtos while it
+''' reads a panel's log are shown by the pop-up's AllaDor and archived to Mvtos\Cop. Each runs in a
+''' process of its own (En_Proceso): the pop-up is a form, and a display time of 0 ends its program.
+''' </summary>
+Public Class PopUpTests
+
+    <Fact>
+    Public Sub Movements_read_from_the_panel_are_shown_and_archived_three_at_most()
+        Nueva_Carpeta()
+        En_Proceso("Tests.PopUpTests.Mostrar_Movimientos")
+    End Sub
+
+    ''' <summary>
+    ''' Four accesses of tag 1234 at door 1 in the panel's log; pop-up on (FConfig 50 xText2 "S", one
+    ''' second a event, as Ctrl018 stores them). Leer_Movimientos writes four files; the pop-up drops
+    ''' the fourth, shows the others in green with the cardholder's name and photo, and archives them.
+    ''' </summary>
+    Public Shared Sub Mostrar_Movimientos()
+        Preparar_Base()
+        ' The folders that LorviVel's start makes: the trace of the log lines, the event files.
+        Directory.CreateDirectory("Log")
+        Directory.CreateDirectory("Mvtos")
+        Dim Foto As String = Path.GetFullPath("ana.png")
+        Using Imagen As New Bitmap(40, 30)
+            Imagen.Save(Foto)
+        End Using
+        Dim Base As String = LorviVel.LorviVel.BASE_DATOS
+        Ejecutar(Base, "Update FConfig set xVal1 = 1, xText2 = 'S' where xCode = 50")
+        Ejecutar(Base, "Insert into FTag (xTag, xName, xPhoto) values (1234, 'Ana Ruiz', '" & Foto & "')")
+        Ejecutar(Base, "Insert into FDoor (xSite, xDoor, xDescription) values (1, 1, 'Entrada')")
+        Using Central As New CentralSimulada
+            LorviVel.LorviVel.SW_CONECTADO = True
+            Dim Registro As String = ""
+            For Segundo As Integer = 10 To 16 Step 2
+                Registro &= Linea(New Date(2024, 3, 15, 10, 20, Segundo), 0, 1234, 1)
+            Next
+            LorviVel.LorviVelF.Grabar_Bloque(1, 512, Registro.PadRight(64, Chr(&HFA)))
+            LorviVel.LorviVelF.Leer_Movimientos("CENTRAL", 1)
+        End Using
+        Assert.Equal(4, Directory.GetFiles("Mvtos", "*.Jalnotor").Length)
+
+        ' What the pop-up shows is read while it shows it: its timer's handler clears it before it returns.
+        Dim Visto As String = Nothing
+        Using Guia As New Conductor(Function(F)
+                                        Dim A As AllaDor = CType(F, AllaDor)
+                                        If A.lblDato3.Visible Then Visto = String.Join("|", A.lblDato1.Text.Substring(0, 18), A.lblDato3.Text, A.BackColor = A.ModeloVerde.BackColor, A.Foto1.Image.Width)
+                                        Return Visto IsNot Nothing
+                                    End Function)
+            Dim Emergente As New AllaDor
+            Emergente.Show()
+            Assert.True(Esperar(Function() Directory.GetFiles("Mvtos", "*.Jalnotor").Length = 0 AndAlso Directory.GetFiles(Path.Combine("Mvtos", "Cop")).Length = 3))
+            Assert.Equal("15/03/2024 10:20:1|Ana Ruiz|True|40", Visto)
+            Emergente.Close()
+        End Using
+    End Sub
+
+    ''' <summary>A panel's 7-byte log line: date and time, type, tag and door, as Leer_Movimientos reads it.</summary>
+    Private Shared Function Linea(ByVal Fecha As Date, ByVal Tipo As Integer, ByVal Tag As Integer, ByVal Puerta As Integer) As String
+        Dim Bits As String = String.Concat({Fecha.Year - 2000, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second \ 2, Tipo, Tag, Puerta}.
+            Zip({7, 4, 5, 5, 6, 5, 4, 12, 8}, Function(Valor, Ancho) Convert.ToString(Valor, 2).PadLeft(Ancho, "0"c)))
+        Return String.Concat(Enumerable.Range(0, 7).Select(Function(I) Chr(Convert.ToInt32(Bits.Substring(I * 8, 8), 2))))
+    End Function
+
+    ''' <summary>A file without CONEXIONMDB is archived without being shown.</summary>
+    <Fact>
+    Public Sub A_file_without_its_database_is_archived_unseen()
+        Nueva_Carpeta()
+        En_Proceso("Tests.PopUpTests.Archivar_Sin_Base")
+    End Sub
+
+    Public Shared Sub Archivar_Sin_Base()
+        Directory.CreateDirectory("Mvtos")
+        AllaDor2.GrabaINI(".\Mvtos\1.Jalnotor", "Movimiento", "Nombre", "Ana Ruiz")
+        Dim Visto As Boolean = False
+        Using Guia As New Conductor(Function(F)
+                                        Visto = Visto OrElse CType(F, AllaDor).lblDato3.Text <> ""
+                                        Return False
+                                    End Function)
+            Dim Emergente As New AllaDor
+            Emergente.Show()
+            Assert.True(Esperar(Function() File.Exists(Path.Combine("Mvtos", "Cop", "1.Jalnotor")) AndAlso Not File.Exists(Path.Combine("Mvtos", "1.Jalnotor"))))
+            Assert.False(Visto)
+            Emergente.Close()
+        End Using
+    End Sub
+
+End Class
