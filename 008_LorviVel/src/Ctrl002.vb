@@ -6,7 +6,8 @@ Imports System.Data.OleDb
 ''' (xPwd = Encriptar(UCase(code)), xLebel = Encriptar(level)). A match sets LoginSucceeded,
 ''' Nivel_Usuario and Usuario_Aplicacion = "M" & level + 1 & the account's place in its block of
 ''' ten, two digits from 01 (Ctrl041 reads it back that way). A wrong code is refused and may be
-''' typed again; Cancel leaves LoginSucceeded False.
+''' typed again; Cancel leaves LoginSucceeded False. Upgrade2 logs in against the old CT3000
+''' database, whose FUser columns have no "x" prefix (Number, Pwd, Lebel).
 ''' </summary>
 Friend Class Ctrl002
     Inherits System.Windows.Forms.Form
@@ -28,16 +29,18 @@ Friend Class Ctrl002
         Dim Ds As New DataSet
         Dim Fila As DataRow
         Dim Numero As Integer
+        Dim x As String
 
         Db.Open()
-        Adaptador = New OleDbDataAdapter("Select * from FUser Order by xNumber", Db)
+        Adaptador = New OleDbDataAdapter("Select * from FUser", Db)
         Adaptador.Fill(Ds)
         Db.Close()
+        x = If(Ds.Tables(0).Columns.Contains("xPwd"), "x", "")
 
-        For Each Fila In Ds.Tables(0).Rows
-            If Trim(Validar(Fila!xPwd)) <> "" And Desencriptar(Trim(Validar(Fila!xPwd))) = UCase(Trim(txtPassword.Text)) Then
-                Numero = Valor(Fila!xNumber)
-                Nivel_Usuario = Valor(Desencriptar(Trim(Validar(Fila!xLebel))))
+        For Each Fila In Ds.Tables(0).Select("", x & "Number")
+            If Trim(Validar(Fila(x & "Pwd"))) <> "" And Desencriptar(Trim(Validar(Fila(x & "Pwd")))) = UCase(Trim(txtPassword.Text)) Then
+                Numero = Valor(Fila(x & "Number"))
+                Nivel_Usuario = Valor(Desencriptar(Trim(Validar(Fila(x & "Lebel")))))
                 Usuario_Aplicacion = "M" & (Nivel_Usuario + 1) & Format((Numero Mod 10) + 1, "00")
                 LoginSucceeded = True
                 Me.Close()
