@@ -151,7 +151,8 @@ Friend Class Conductor
 
     Private Sub Reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Reloj.Tick
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If F.IsDisposed OrElse Not F.Visible OrElse Not Atendidos.Add(F) Then Continue For
+            ' A form that recreates its window (as one whose ShowInTaskbar changes) has none for a moment.
+            If F.IsDisposed OrElse Not F.Visible OrElse Not F.IsHandleCreated OrElse Not Atendidos.Add(F) Then Continue For
             Dim Texto As FieldInfo = F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If Texto IsNot Nothing Then
                 Mensajes.Add(CStr(Texto.GetValue(F)))

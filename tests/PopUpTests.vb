@@ -2,9 +2,10 @@ Imports System.Drawing
 Imports LANRAREXPop
 
 ''' <summary>
-''' LOG-EV1Pop (JOBS P1): the event files that LorviVel's Leer_Movimientos writes into Mvtos while it
-''' reads a panel's log are shown by the pop-up's AllaDor and archived to Mvtos\Cop. Each runs in a
-''' process of its own (En_Proceso): the pop-up is a form, and a display time of 0 ends its program.
+''' LOG-EV1Pop (JOBS P1, P2): the event files that LorviVel's Leer_Movimientos writes into Mvtos while
+''' it reads a panel's log are shown by the pop-up's AllaDor, with the recorded video where the door
+''' has it, and archived to Mvtos\Cop. Each runs in a process of its own (En_Proceso): the pop-up is
+''' a form, and a display time of 0 ends its program.
 ''' </summary>
 Public Class PopUpTests
 
@@ -16,7 +17,7 @@ Public Class PopUpTests
 
     ''' <summary>
     ''' Four accesses of tag 1234 at door 1 in the panel's log; pop-up on (FConfig 50 xText2 "S", one
-    ''' second a event, as Ctrl018 stores them). Leer_Movimientos writes four files; the pop-up drops
+    ''' second an event, as Ctrl018 stores them). Leer_Movimientos writes four files; the pop-up drops
     ''' the fourth, shows the others in green with the cardholder's name and photo, and archives them.
     ''' </summary>
     Public Shared Sub Mostrar_Movimientos()
@@ -67,8 +68,9 @@ Public Class PopUpTests
 
     ''' <summary>
     ''' JOBS P2: with video on (the event file's Video "S", which Leer_Movimientos writes when FConfig
-    ''' 50 xText14 is "S"), an event at a door with a recorder of type 0 opens AllaDor3 inside the pop-up's right edge, replaying from the recorder (the stand-in
-    ''' Recorder.exe), and closes it with the event.
+    ''' 50 xText14 is "S"), an event at a door with a recorder of type 0 opens AllaDor3 inside the
+    ''' pop-up's right edge, replaying from the recorder (the stand-in Recorder.exe), and closes it
+    ''' with the event.
     ''' </summary>
     <Fact>
     Public Sub With_video_on_the_recorder_type_0_replay_opens_beside_the_popup()
@@ -80,28 +82,31 @@ Public Class PopUpTests
         Preparar_Base()
         Dim Base As String = LorviVel.LorviVel.BASE_DATOS
         Using Grabador As Process = Process.Start(New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Recorder.exe") & " 0") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Puerto As String = Grabador.StandardOutput.ReadLine().Split(":"c)(1)
-            Ejecutar(Base, "Update FConfig set xVal1 = 1 where xCode = 50")
-            Ejecutar(Base, "Insert into FVidWriter (xNb, xIP, xPort, xUser, xPassWord, xPortHttp, xType) values (1, '127.0.0.1', '" & Puerto & "', 'admin', 'admin', '" & Puerto & "', '0')")
-            Ejecutar(Base, "Insert into FDoor (xSite, xDoor, xWriter, xCameraNb, xSgPre, xSgPost) values (1, 1, 1, 1, 1, 2)")
-            Directory.CreateDirectory("Mvtos")
-            For Each Clave As String() In {({"CONEXIONMDB", LorviVel.LorviVel.CONEXIONMDB}), ({"FechaHora", Format(Now.AddSeconds(-30), "dd/MM/yyyy HH:mm:ss")}), ({"Tipo_Movimiento", "0"}), ({"Sitio", "1"}), ({"xPeriferico", "1"}), ({"Video", "S"})}
-                AllaDor2.GrabaINI(".\Mvtos\1.Jalnotor", "Movimiento", Clave(0), Clave(1))
-            Next
-            Dim Reproduccion As String = Nothing
-            Using Guia As New Conductor(Function(F)
-                                            If Not TypeOf F Is AllaDor3 OrElse CType(F, AllaDor3).lblVideo2.Text = "" Then Return False
-                                            Reproduccion = F.Owner.Name & "|" & (F.Right = F.Owner.Right - 10)
-                                            Return True
-                                        End Function)
-                Dim Emergente As New AllaDor
-                Emergente.Show()
-                Assert.True(Esperar(Function() File.Exists(Path.Combine("Mvtos", "Cop", "1.Jalnotor")), 30))
-                Assert.Equal("AllaDor|True", Reproduccion)
-                Assert.False(Application.OpenForms.OfType(Of AllaDor3).Any())
-                Emergente.Close()
-            End Using
-            Grabador.Kill()
+            Try
+                Dim Puerto As String = Grabador.StandardOutput.ReadLine().Split(":"c)(1)
+                Ejecutar(Base, "Update FConfig set xVal1 = 1 where xCode = 50")
+                Ejecutar(Base, "Insert into FVidWriter (xNb, xIP, xPort, xUser, xPassWord, xPortHttp, xType) values (1, '127.0.0.1', '" & Puerto & "', 'admin', 'admin', '" & Puerto & "', '0')")
+                Ejecutar(Base, "Insert into FDoor (xSite, xDoor, xWriter, xCameraNb, xSgPre, xSgPost) values (1, 1, 1, 1, 1, 2)")
+                Directory.CreateDirectory("Mvtos")
+                For Each Clave As String() In {({"CONEXIONMDB", LorviVel.LorviVel.CONEXIONMDB}), ({"FechaHora", Format(Now.AddSeconds(-30), "dd/MM/yyyy HH:mm:ss")}), ({"Tipo_Movimiento", "0"}), ({"Sitio", "1"}), ({"xPeriferico", "1"}), ({"Video", "S"})}
+                    AllaDor2.GrabaINI(".\Mvtos\1.Jalnotor", "Movimiento", Clave(0), Clave(1))
+                Next
+                Dim Reproduccion As String = Nothing
+                Using Guia As New Conductor(Function(F)
+                                                If Not TypeOf F Is AllaDor3 OrElse CType(F, AllaDor3).lblVideo2.Text = "" Then Return False
+                                                Reproduccion = F.Owner.Name & "|" & (F.Right = F.Owner.Right - 10)
+                                                Return True
+                                            End Function)
+                    Dim Emergente As New AllaDor
+                    Emergente.Show()
+                    Assert.True(Esperar(Function() File.Exists(Path.Combine("Mvtos", "Cop", "1.Jalnotor")), 30))
+                    Assert.Equal("AllaDor|True", Reproduccion)
+                    Assert.False(Application.OpenForms.OfType(Of AllaDor3).Any())
+                    Emergente.Close()
+                End Using
+            Finally
+                Grabador.Kill()
+            End Try
         End Using
     End Sub
 

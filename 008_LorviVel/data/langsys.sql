@@ -699,8 +699,8 @@ INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('General', 200, 'La
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('General', 5005, 'LOG-EV1');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade', 10, 'Indique la base de datos de origen.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade', 11, 'Error al convertir la base de datos.');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade1', 1, 'Indique el nombre de la instalación.');
-INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade40', 1, 'La instalación ya existe.');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade1', 1, 'La conversión requiere un operador de nivel 0.');
+INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade40', 1, 'Indique el nombre de la instalación.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade40', 3, 'Conversión terminada.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('Upgrade40', 4, 'La base de datos no existe.');
 INSERT INTO FMensajes (Formulario, Mensaje, Espanol) VALUES ('USB', 1, 'No está conectado con las centrales.');

@@ -182,8 +182,10 @@ Err_Grabar:
 
         On Error Resume Next
         ' Under Resume Next a missing or unreadable file leaves FileSize at 0 and gets the same
-        ' message as an empty file.
-        FileSize = FileLen(Trim(TextBox1.Text))
+        ' message as an empty file. (Mono's FileLen doesn't map the backslashes of Upgrade2's
+        ' "Jalnotor+Data_<name>\DatsysNet.mdb" as MONO_IOMAP does for opening: they become the
+        ' system's separator, which on Windows they are.)
+        FileSize = FileLen(Replace(Trim(TextBox1.Text), "\", IO.Path.DirectorySeparatorChar))
         If FileSize = 0 Then
             MsgBox(Mensaje("Upgrade40", 4), MsgBoxStyle.Information, Me.Name)
             TextBox1.Focus()
