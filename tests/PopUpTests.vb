@@ -110,6 +110,33 @@ Public Class PopUpTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' LorviVel starts the pop-up (Cargar_PopUp, at its start and after Ctrl018's settings) when
+    ''' FConfig 50 xText2 is "S": LOG-EV1Pop.exe from the program's folder, working in LorviVel's
+    ''' working folder, where it archives the event file found. A display time of 0 then ends it.
+    ''' </summary>
+    <Fact>
+    Public Sub LorviVel_starts_the_popup_in_its_working_folder()
+        Nueva_Carpeta()
+        En_Proceso("Tests.PopUpTests.Arrancar_Emergente")
+    End Sub
+
+    Public Shared Sub Arrancar_Emergente()
+        Preparar_Base()
+        Dim Base As String = LorviVel.LorviVel.BASE_DATOS
+        Ejecutar(Base, "Update FConfig set xVal1 = 1, xText2 = 'S' where xCode = 50")
+        Directory.CreateDirectory("Mvtos")
+        LorviVel.LorviVel.GrabaINI(".\Mvtos\1.Jalnotor", "Movimiento", "CONEXIONMDB", LorviVel.LorviVel.CONEXIONMDB)
+        LorviVel.LorviVel.Cargar_PopUp()
+        Try
+            Assert.True(Esperar(Function() File.Exists(Path.Combine("Mvtos", "Cop", "1.Jalnotor")), 30))
+        Finally
+            ' The pop-up's own rule ends it: a display time of 0, read with the next event.
+            Ejecutar(Base, "Update FConfig set xVal1 = 0 where xCode = 50")
+            LorviVel.LorviVel.GrabaINI(".\Mvtos\2.Jalnotor", "Movimiento", "CONEXIONMDB", LorviVel.LorviVel.CONEXIONMDB)
+        End Try
+    End Sub
+
     ''' <summary>A file without CONEXIONMDB is archived without being shown.</summary>
     <Fact>
     Public Sub A_file_without_its_database_is_archived_unseen()

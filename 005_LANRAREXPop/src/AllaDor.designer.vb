@@ -211,6 +211,7 @@ Partial Class AllaDor
         Me.Controls.Add(Me.Fondo)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "AllaDor"
+        Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.TopMost = True
         Me.TransparencyKey = System.Drawing.Color.White

@@ -18,6 +18,8 @@ Public Class AllaDor
         ' area.
         Me.Top = Screen.PrimaryScreen.WorkingArea.Height - Me.Height - 10
         Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width - 10
+        ' The designer sets it too: Mono, when it changes on a window already made, makes a second
+        ' window and leaves the first on screen.
         ShowInTaskbar = False
         Iniciar_Campos()
         Timer1.Enabled = True

@@ -1122,7 +1122,9 @@ Salir:
         Conex.Close()
 
         If lanzar_popup Then
-            resultado = Shell("LOG-EV1Pop.exe", AppWinStyle.NormalNoFocus)
+            ' Windows looks for the pop-up in the program's own folder first (the run folder); Mono's
+            ' Shell looks for a bare name only along PATH, so the folder is named.
+            resultado = Shell(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "LOG-EV1Pop.exe"), AppWinStyle.NormalNoFocus)
         End If
 
     End Sub
