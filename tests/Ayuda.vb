@@ -82,9 +82,12 @@ Friend Module Ayuda
         Inicio.EnvironmentVariables("MONO_IOMAP") = "all"
         Using P As Process = Process.Start(Inicio)
             Dim Errores As Threading.Tasks.Task(Of String) = P.StandardError.ReadToEndAsync()
-            Dim Salida As String = P.StandardOutput.ReadToEnd()
+            Dim Salida As Threading.Tasks.Task(Of String) = P.StandardOutput.ReadToEndAsync()
+            ' Read asynchronously: a blocking read would wait past the time limit for a child that
+            ' hangs (and for a panel stand-in it started, which keeps its error output open).
             If Not P.WaitForExit(Segundos * 1000) Then P.Kill()
-            Assert.True(Salida.Contains("OK"), Metodo & ":" & vbLf & Salida & Errores.Result)
+            Dim Texto As String = If(Salida.Wait(5000), Salida.Result, "") & If(Errores.Wait(5000), Errores.Result, "")
+            Assert.True(Texto.Contains("OK"), Metodo & ":" & vbLf & Texto)
         End Using
     End Sub
 
