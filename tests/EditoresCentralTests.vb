@@ -13,16 +13,26 @@ Public Class EditoresCentralTests
     ''' <summary>
     ''' Opens a menu form as Ctrl001.Lanzador does (New, ShowDialog), runs Accion on it once shown
     ''' and closes it. Accion is posted to the form's message loop, not run inside the Conductor's
-    ''' tick, so that the message boxes it opens are answered (with Respuesta). Returns their texts.
+    ''' tick, so that the message boxes it opens are answered (with Respuesta); what it throws is
+    ''' thrown again here. Returns the message boxes' texts.
     ''' </summary>
     Private Shared Function Abrir(Of T As {Form, New})(ByVal Accion As Action(Of T), Optional ByVal Respuesta As DialogResult = DialogResult.Yes) As List(Of String)
-        Using Formulario As New T, Guia As New Conductor(Function(F) F Is Formulario AndAlso F.BeginInvoke(Sub()
-                                                                                                              Accion(Formulario)
-                                                                                                              Formulario.Close()
-                                                                                                          End Sub) IsNot Nothing)
-            Guia.Respuesta = Respuesta
-            Formulario.ShowDialog()
-            Return Guia.Mensajes
+        Dim Fallo As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
+        Using Formulario As New T
+            Dim Paso As Action = Sub()
+                                     Try
+                                         Accion(Formulario)
+                                     Catch Ex As Exception
+                                         Fallo = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Ex)
+                                     End Try
+                                     Formulario.Close()
+                                 End Sub
+            Using Guia As New Conductor(Function(F) F Is Formulario AndAlso F.BeginInvoke(Paso) IsNot Nothing)
+                Guia.Respuesta = Respuesta
+                Formulario.ShowDialog()
+                If Fallo IsNot Nothing Then Fallo.Throw()
+                Return Guia.Mensajes
+            End Using
         End Using
     End Function
 
@@ -170,6 +180,119 @@ Public Class EditoresCentralTests
             ' 4 from the top) and level (20).
             Assert.Equal({1, &H12, 2, 0}, Octetos(387, 8, 4))
             Assert.Equal({&H10, 0, 0, 0, 3}, Octetos(387, 16, 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MAE_saves_an_evacuation_plan_and_sends_RELOUT_and_RELENT()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Planes")
+    End Sub
+
+    Public Shared Sub Planes()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Ejecutar(BASE_DATOS, "Insert into FDoor (xSite, xDoor, xDescription, xType) values (1, 2, 'Salida', '101')")
+            Ejecutar(BASE_DATOS, "Insert into FPrf (xSite, xPrf, xName) values (1, 7, 'Evacuar')")
+            SW_CONECTADO = True
+            Abrir(Of Ctrl068)(Sub(E)
+                                  E.ComboBox1.SelectedIndex = 1
+                                  E.ComboPStart1.SelectedIndex = 1
+                                  E.ComboNStart1.SelectedIndex = 3
+                                  E.Command3.PerformClick()
+                              End Sub)
+            Assert.Equal({7.0, 2.0, 3.0}, Tabla(BASE_DATOS, "Select xPrf1, xDoorStart1, xInStart1 from FPlan where xSite = 1").Rows(0).ItemArray.Select(Function(V) CDbl(V)).ToArray())
+            ' RELOUT: plan 1's profile at byte 27833 (block 434, offset 57); RELENT: code 3001 at
+            ' door 2, input 3 (bytes 548-549: block 8, offset 36).
+            Assert.Equal({7}, Octetos(434, 57, 1))
+            Assert.Equal({&H30, &H1}, Octetos(8, 36, 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MAQ_writes_the_anti_passback_grade_and_a_tags_state_to_the_panel()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Antipassback")
+    End Sub
+
+    Public Shared Sub Antipassback()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Ejecutar(BASE_DATOS, "Insert into FTag (xTag, xName, xId) values (25, 'Ana', '0A1B2C3D')")
+            Ejecutar(BASE_DATOS, "Insert into FZones (xSite, xGrade) values (1, 0)")
+            SW_CONECTADO = True
+            Dim Mensajes As List(Of String) = Abrir(Of Ctrl053)(Sub(A)
+                                                                    ' The form reads the panel's state on its own timer after Load.
+                                                                    Esperar(Function() Not A.Timer1.Enabled AndAlso A.Command3.Enabled)
+                                                                    A.ComboBox1.SelectedIndex = 2
+                                                                    A.DataGrid1.Item(4, 0).Value = True
+                                                                    A.Command3.PerformClick()
+                                                                End Sub)
+            Assert.Equal(Mensaje("Ctrl053", 103), Mensajes.Last())
+            Assert.Equal(2.0, CDbl(Tabla(BASE_DATOS, "Select xGrade from FZones where xSite = 1").Rows(0)(0)))
+            ' The grade at block 387, offset 58; tag 25's state (second entry relay) at byte 24 of block 456.
+            Assert.Equal({2}, Octetos(387, 58, 1))
+            Assert.Equal({&H40}, Octetos(456, 24, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MAK_shows_relay_and_input_state_drives_a_relay_and_renames_it()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Arbol_En_Vivo")
+    End Sub
+
+    Public Shared Sub Arbol_En_Vivo()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Ejecutar(BASE_DATOS, "Insert into FDoor (xSite, xDoor, xDescription, xType) values (1, 5, 'Garaje', '101')")
+            SW_CONECTADO = True
+            ' Door 5's outputs as the panel holds them (Leer_Estado_Reles: door + 11).
+            Dim Reles As Func(Of Integer) = Function() Asc(Mid(Leer_Estado_Reles(1), 16, 1))
+            Abrir(Of Ctrl069)(Sub(K)
+                                  Dim Rele As TreeNode = K.Tvw.Nodes.Find("01005R2", True)(0)
+                                  K.Tvw.SelectedNode = Rele
+                                  K.M2.PerformClick()
+                                  ' The state timer shows the held relay in the tree and the list, the input off.
+                                  Assert.True(Esperar(Function() Rele.ImageIndex = 11 AndAlso Valor(K.DataGrid1.Item(1, 0).Value) = 5, 10))
+                                  Assert.Equal(15, K.Tvw.Nodes.Find("01005E1", True)(0).ImageIndex)
+                                  K.M3.PerformClick()
+                                  Assert.Equal(0, Reles())
+                                  K.M1.PerformClick()
+                                  Assert.Equal(2, Reles())
+                                  K.M8.PerformClick()
+                                  K.TextBox1.Text = "Barrera"
+                                  K.btnAceptar.PerformClick()
+                              End Sub)
+            Assert.Equal("Barrera", Trim(CStr(Tabla(BASE_DATOS, "Select xNameRele2 from FDoor where xSite = 1 and xDoor = 5").Rows(0)(0))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MTY_MTX_list_who_is_present_and_absent_per_zone_from_the_panel()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Presencia_Ausencia_Zonas")
+    End Sub
+
+    Public Shared Sub Presencia_Ausencia_Zonas()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Ejecutar(BASE_DATOS, "Insert into FTag (xTag, xName, xId) values (25, 'Ana', '0A1B2C3D')")
+            SW_CONECTADO = True
+            ' The panel's zone state: tag 25 (byte 24 of block 456) inside zone 1 (top bit).
+            Grabar_Bloque(1, 456, New String(Chr(0), 24) & Chr(&H80) & New String(Chr(0), 39))
+            Presencia_Ausencia = "P"
+            Abrir(Of Ctrl048)(Sub(P)
+                                  P.Command3.PerformClick()
+                                  Assert.Equal({"25", "Ana", "1"}, {CStr(P.DataGrid1.Item(0, 0).Value), CStr(P.DataGrid1.Item(1, 0).Value), P.Label9.Text})
+                              End Sub)
+            Presencia_Ausencia = "A"
+            Abrir(Of Ctrl048)(Sub(A)
+                                  A.Command3.PerformClick()
+                                  ' Of the 3000 tags, all but 25 are out of zone 1; all are out of zone 2.
+                                  Assert.Equal({"2999", "3000"}, {A.Label9.Text, A.Label10.Text})
+                                  Assert.Equal("Ana", CStr(A.DataGrid2.Item(1, 24).Value))
+                              End Sub)
         End Using
     End Sub
 
