@@ -13,8 +13,9 @@ Friend Class CentralSimulada
     Public ReadOnly Puerto_Lector As Integer
     Private ReadOnly Proceso As Process
 
-    Public Sub New(Optional ByVal Codigo_Sitio As String = CODIGO_SITIO, Optional ByVal Codigo_Central As String = CODIGO_CENTRAL)
-        Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Panel.exe") & " 0 " & CODIGO_SITIO & " " & CODIGO_CENTRAL & " 0") With {
+    ''' <param name="Lector">the plate reader's port (0: a free one); Ctrl008 offers 18700-18799.</param>
+    Public Sub New(Optional ByVal Codigo_Sitio As String = CODIGO_SITIO, Optional ByVal Codigo_Central As String = CODIGO_CENTRAL, Optional ByVal Lector As Integer = 0)
+        Dim Inicio As New ProcessStartInfo("mono", Path.Combine(Carpeta_Run, "Panel.exe") & " 0 " & CODIGO_SITIO & " " & CODIGO_CENTRAL & " " & Lector) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Proceso = Process.Start(Inicio)
         Puerto = CInt(Proceso.StandardOutput.ReadLine().Split(":"c)(1))

@@ -296,4 +296,115 @@ Public Class EditoresCentralTests
         End Using
     End Sub
 
+    ''' <summary>Door 7 of site 1 with the stand-in's plate reader, as Ctrl008 saves it.</summary>
+    Private Shared Sub Puerta_Con_Lector(ByVal Panel As CentralSimulada)
+        Ejecutar(BASE_DATOS, "Insert into FDoor (xSite, xDoor, xDescription, xType, xLecSN, xIPLec, xPortLec, xCodCLec, xCodSLec) values (1, 7, 'Parking', '101', 'S', '127.0.0.1', " & Panel.Puerto_Lector & ", '" & CentralSimulada.CODIGO_CENTRAL & "', '" & CentralSimulada.CODIGO_SITIO & "')")
+    End Sub
+
+    <Fact>
+    Public Sub MCM_sends_the_plate_table_to_the_plate_readers()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Matriculas")
+    End Sub
+
+    Public Shared Sub Matriculas()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Puerta_Con_Lector(Panel)
+            Ejecutar(BASE_DATOS, "Insert into FTag (xTag, xName, xId, xPlate) values (5, 'Ana', '0A1B2C3D', '1234ABC')")
+            Dim Mensajes As List(Of String) = Abrir(Of Ctrl077)(Sub(M) M.Command1.PerformClick())
+            Assert.Equal({Mensaje("Ctrl011", 18)}, Mensajes)
+            ' Tag 5 opens block 1 of the reader's table: the plate right-aligned in 12 bytes, NUL
+            ' for space, then the card id. Read back with the reader's @RB, the key of its codes.
+            Dim Orden As String = Encriptar_Comunicacion(CentralSimulada.CODIGO_SITIO, CentralSimulada.CODIGO_CENTRAL) & CentralSimulada.CODIGO_CENTRAL & "0001"
+            Dim Respuesta As Byte() = Leer_Datos_Lector(1, 7, "@RB" & String.Concat(Enumerable.Range(0, 8).Select(Function(I) Chr(Convert.ToInt32(Orden.Substring(I * 2, 2), 16)))))
+            Assert.Equal(New String(Chr(0), 5) & "1234ABC" & Chr(&HA) & Chr(&H1B) & Chr(&H2C) & Chr(&H3D), Text.Encoding.Default.GetString(Respuesta, 11, 16))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MAP_Ctrl008_reads_and_writes_the_doors_plate_reader()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Lector_De_Matriculas")
+    End Sub
+
+    Public Shared Sub Lector_De_Matriculas()
+        Preparar_Base()
+        ' Ctrl008 offers the reader ports 18700-18799: the stand-in's reader takes a free one.
+        Dim Puerto As Integer = Enumerable.Range(18700, 100).First(Function(P)
+                                                                       Try
+                                                                           Dim Prueba As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, P)
+                                                                           Prueba.Start()
+                                                                           Prueba.Stop()
+                                                                           Return True
+                                                                       Catch
+                                                                           Return False
+                                                                       End Try
+                                                                   End Function)
+        Using Panel As New CentralSimulada(Lector:=Puerto)
+            Puerta_Con_Lector(Panel)
+            SW_MATRICULAS = True
+            ' The reader's configuration (@RC) fills the tab; a new name and codes are written (@WC).
+            Dim Mensajes As List(Of String) = Abrir(Of Ctrl008)(Sub(D)
+                                                                    Assert.Equal({"127.0.0.1", Puerto.ToString(), "00-00-00-00-00-00"}, {D.TextBox5.Text, D.ComboBox8.Text, D.lblMACx.Text})
+                                                                    D.TextBox9.Text = "PORTON"
+                                                                    D.TextBox7.Text = "5678"
+                                                                    D.TextBox8.Text = "87654321"
+                                                                    D.btnAceptar.PerformClick()
+                                                                End Sub)
+            Assert.Equal({Mensaje("Ctrl008", 2)}, Mensajes)
+            Assert.Equal({"5678", "87654321"}, Tabla(BASE_DATOS, "Select xCodCLec, xCodSLec from FDoor where xSite = 1 and xDoor = 7").Rows(0).ItemArray.Select(Function(V) Trim(CStr(V))).ToArray())
+            ' Opened again, the form reads the reader with the new codes: it took them, and the name.
+            Abrir(Of Ctrl008)(Sub(D) Assert.Equal("PORTON", D.TextBox9.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MUG_Ctrl005_sends_the_unknown_users_flag_to_the_panels()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Desconocidos")
+    End Sub
+
+    Public Shared Sub Desconocidos()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Conectar()
+            Abrir(Of Ctrl005)(Sub(G)
+                                  G.chkDesconocidos.Checked = True
+                                  G.Command3.PerformClick()
+                              End Sub)
+            ' Block 6, byte 39; the form shows it again from the panel.
+            Assert.Equal({1}, Octetos(6, 39, 1))
+            Abrir(Of Ctrl005)(Sub(G) Assert.True(G.chkDesconocidos.Checked))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MAU_Ctrl009_sends_only_the_blocks_of_the_saved_tag()
+        Nueva_Carpeta()
+        En_Proceso("Tests.EditoresCentralTests.Enviar_Tag")
+    End Sub
+
+    Public Shared Sub Enviar_Tag()
+        Preparar_Base()
+        Using Panel As New CentralSimulada
+            Ejecutar(BASE_DATOS, "Insert into FTag (xTag, xName, xId) values (25, 'Ana', '0A1B2C3D')")
+            Conectar()
+            Abrir(Of Ctrl009)(Sub(U)
+                                  U.TextBox1.Text = "70"
+                                  U.TextBox2.Text = "Luis"
+                                  U.TextBox3.Text = "1A2B3C4D"
+                                  U.ComboBox1.Text = "12"
+                                  U.chkRele1.Checked = True
+                                  U.Command3.PerformClick()
+                              End Sub)
+            Assert.Equal(1, Tabla(BASE_DATOS, "Select * from FTag where xTag = 70 and xName = 'Luis' and xActiveRelay = '10'").Rows.Count)
+            ' Tag 70's id (block 156, offset 20) and relay + group byte (block 341, offset 5) are
+            ' sent; tag 25's block (153) is not, though the database holds it.
+            Assert.Equal({&H1A, &H2B, &H3C, &H4D}, Octetos(156, 20, 4))
+            Assert.Equal({&H8C}, Octetos(341, 5, 1))
+            Assert.Equal({0, 0, 0, 0}, Octetos(153, 32, 4))
+        End Using
+    End Sub
+
 End Class

@@ -326,8 +326,9 @@ Salir:  'Esperamos que todos están disponibles o error
             DatosRecibidos = Mid(DatosRecibidos, 1, 38) & Chr(0) & Chr(0) & Chr(0) & Chr(0) & Mid(DatosRecibidos, 43, Len(DatosRecibidos))
         End If
 
-        ' The label is padded with spaces or cut to exactly 16 characters.
-        DatosRecibidos = Mid(DatosRecibidos, 1, 16) & Mid(TextBox9.Text & Space(16), 1, 16) & Mid(DatosRecibidos, 33, 31)
+        ' The label is padded with spaces or cut to exactly 16 characters. The 32 characters after
+        ' it keep the block at 64: with 31 the @WC frame was a byte short of its 75.
+        DatosRecibidos = Mid(DatosRecibidos, 1, 16) & Mid(TextBox9.Text & Space(16), 1, 16) & Mid(DatosRecibidos, 33, 32)
         Paso = "22"
 
         DatosEnviar = "@WC" & Prueba & Codigo_0 & Chr(0) & Chr(0) & Mid(DatosRecibidos, 1, 64)
