@@ -360,7 +360,7 @@ Public Class EditoresCentralTests
     End Sub
 
     <Fact>
-    Public Sub MUG_Ctrl005_sends_the_unknown_users_flag_to_the_panels()
+    Public Sub MUG_Ctrl005_sends_the_unknown_users_flag_to_each_panel_and_reports_one_out_of_reach()
         Nueva_Carpeta()
         En_Proceso("Tests.EditoresCentralTests.Desconocidos")
     End Sub
@@ -368,11 +368,14 @@ Public Class EditoresCentralTests
     Public Shared Sub Desconocidos()
         Preparar_Base()
         Using Panel As New CentralSimulada
+            ' Site 2 has no panel: it is reported, and the write to it gives up.
+            Ejecutar(BASE_DATOS, "Insert into FSites (xSite, xName) values (2, 'Norte')")
             Conectar()
-            Abrir(Of Ctrl005)(Sub(G)
-                                  G.chkDesconocidos.Checked = True
-                                  G.Command3.PerformClick()
-                              End Sub)
+            Dim Mensajes As List(Of String) = Abrir(Of Ctrl005)(Sub(G)
+                                                                    G.chkDesconocidos.Checked = True
+                                                                    G.Command3.PerformClick()
+                                                                End Sub)
+            Assert.Contains(Mensaje("Ctrl032", 58), Mensajes)
             ' Block 6, byte 39; the form shows it again from the panel.
             Assert.Equal({1}, Octetos(6, 39, 1))
             Abrir(Of Ctrl005)(Sub(G) Assert.True(G.chkDesconocidos.Checked))

@@ -230,11 +230,16 @@ Salir:
         If Not SW_CONECTADO Then Return Enviado_Datos_Leido
         While SEMAFORO = "ROJO" : Esperar(1) : End While
         SEMAFORO = "ROJO"
-        ' An unrecognised TIPO_CONEXION sends nothing and returns 76 spaces.
-        If TIPO_CONEXION = "USB" Then Enviado_Datos_Leido = Grabar_Datos_Usb(Sitio, Mensaje_Datos)
-        If TIPO_CONEXION = "IP" Then Enviado_Datos_Leido = Grabar_Datos_IP(Sitio, Mensaje_Datos)
-        If TIPO_CONEXION = "USBHID" Then Enviado_Datos_Leido = Grabar_Datos_UsbHID(Sitio, Mensaje_Datos)
-        SEMAFORO = "VERDE"
+        ' The flag is given back even when the write throws (a site whose panel can't be
+        ' reached): left "ROJO", the caller's retry would wait for it forever.
+        Try
+            ' An unrecognised TIPO_CONEXION sends nothing and returns 76 spaces.
+            If TIPO_CONEXION = "USB" Then Enviado_Datos_Leido = Grabar_Datos_Usb(Sitio, Mensaje_Datos)
+            If TIPO_CONEXION = "IP" Then Enviado_Datos_Leido = Grabar_Datos_IP(Sitio, Mensaje_Datos)
+            If TIPO_CONEXION = "USBHID" Then Enviado_Datos_Leido = Grabar_Datos_UsbHID(Sitio, Mensaje_Datos)
+        Finally
+            SEMAFORO = "VERDE"
+        End Try
         Return Enviado_Datos_Leido
     End Function
 
