@@ -40,11 +40,15 @@ Public Class FormsTest
                             Where(Function(t) GetType(Form).IsAssignableFrom(t) AndAlso Not t.IsAbstract).OrderBy(Function(t) t.Name)
                         thrown = Nothing
                         Try
-                            Using f As Form = CType(Activator.CreateInstance(formType, True), Form)
-                                current = f
-                                If formType IsNot GetType(LorviVel.Ctrl001) Then f.Show()
-                                Application.DoEvents()
-                            End Using
+                            Dim f As Form = CType(Activator.CreateInstance(formType, True), Form)
+                            current = f
+                            Console.WriteLine(formType.FullName)
+                            If formType IsNot GetType(LorviVel.Ctrl001) Then f.Show()
+                            Application.DoEvents()
+                            ' LOG-EV1Pop's main form is only hidden: its Load sets ShowInTaskbar, which
+                            ' makes Mono recreate its window, and after Dispose the old window stays and
+                            ' asks for painting without end, so no later DoEvents would return.
+                            If TypeOf f Is LANRAREXPop.AllaDor Then f.Hide() Else f.Dispose()
                         Catch ex As Exception
                             thrown = If(TypeOf ex Is TargetInvocationException, ex.InnerException, ex)
                         End Try
