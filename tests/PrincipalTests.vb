@@ -225,7 +225,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Unattended_E_exports_to_the_panels_and_I_imports_from_them()
+    Public Sub Unattended_E_exports_to_the_panels_and_I_imports_from_them_into_the_named_installation()
         Preparar_Base()
         ' The folder of an installation already started once, which made Log (the movements' trace).
         Directory.CreateDirectory("Log")
@@ -236,10 +236,13 @@ Public Class PrincipalTests
             Assert.Equal(BLOQUE_HORARIO_1, Bytes_Central(0, 9))
             Grabar(512, Registro(Today.AddHours(9), 0, 7, 1) & New String(Chr(&HFA), 57))
             Ejecutar(BASE_DATOS, "Update FHour set xHourI1 = 0 where xSite = 1")
-            Desatendido("I" & CentralSimulada.CODIGO_SITIO)
+            ' The import names installation 1, the command line's "-site" form.
+            Directory.CreateDirectory("Jalnotor+Data_1")
+            File.Copy(BASE_DATOS, "Jalnotor+Data_1/DatsysNet.mdb")
+            Desatendido("I" & CentralSimulada.CODIGO_SITIO & "-1")
         End Using
-        Assert.Equal(830.0, Tabla(BASE_DATOS, "Select xHourI1 from FHour where xSite = 1 and xHour like 'H01%'").Rows(0)(0))
-        Assert.Equal(7.0, Tabla(BASE_DATOS, "Select xTag from FMvtos").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Equal(830.0, Tabla("Jalnotor+Data_1/DatsysNet.mdb", "Select xHourI1 from FHour where xSite = 1 and xHour like 'H01%'").Rows(0)(0))
+        Assert.Equal(7.0, Tabla("Jalnotor+Data_1/DatsysNet.mdb", "Select xTag from FMvtos").Rows.Cast(Of DataRow).Single()(0))
     End Sub
 
     ''' <summary>

@@ -278,8 +278,8 @@ Partial Friend Class Ctrl001
                 On Error Resume Next
                 ' FileLen raises an error for a missing file, and Resume Next skips it, leaving
                 ' Longitud at 0. A missing file and an empty file both end the run. Errors stay
-                ' ignored for the rest of this routine.
-                Longitud = FileLen(BASE_DATOS)
+                ' ignored for the rest of this routine. (Mono's FileLen doesn't map the backslash.)
+                Longitud = FileLen(Replace(BASE_DATOS, "\", IO.Path.DirectorySeparatorChar))
 
                 If Longitud = 0 Then
                     MsgBox(Mensaje("Upgrade40", 4), MsgBoxStyle.Question, "Log-Ev1")
