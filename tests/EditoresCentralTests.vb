@@ -12,9 +12,9 @@ Public Class EditoresCentralTests
 
     ''' <summary>
     ''' Opens a menu form as Ctrl001.Lanzador does (New, ShowDialog), runs Accion on it once shown
-    ''' and closes it. Accion is posted to the form's message loop, not run inside the Conductor's
-    ''' tick, so that the message boxes it opens are answered (with Respuesta); what it throws is
-    ''' thrown again here. Returns the message boxes' texts.
+    ''' and closes it (the Conductor runs it outside its timer's tick, so the message boxes it opens
+    ''' are answered, with Respuesta); what it throws is thrown again here. Returns the message
+    ''' boxes' texts.
     ''' </summary>
     Private Shared Function Abrir(Of T As {Form, New})(ByVal Accion As Action(Of T), Optional ByVal Respuesta As DialogResult = DialogResult.Yes) As List(Of String)
         Dim Fallo As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
@@ -27,7 +27,11 @@ Public Class EditoresCentralTests
                                      End Try
                                      Formulario.Close()
                                  End Sub
-            Using Guia As New Conductor(Function(F) F Is Formulario AndAlso F.BeginInvoke(Paso) IsNot Nothing)
+            Using Guia As New Conductor(Function(F)
+                                            If F IsNot Formulario Then Return False
+                                            Paso()
+                                            Return True
+                                        End Function)
                 Guia.Respuesta = Respuesta
                 Formulario.ShowDialog()
                 If Fallo IsNot Nothing Then Fallo.Throw()

@@ -20,10 +20,7 @@ Public Class InformesTests
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "insert into FGroups (xSite, xGroups, xName, xPrf1, xAntipass) values (1, 1, 'Grupo Uno', 0, 'S'), (1, 2, 'Grupo Dos', 5, 'N'), (1, 3, 'Grupo Tres', 0, 'N')")
         Ejecutar(Base, "insert into FPrf (xSite, xPrf, xName) values (1, 5, 'Perfil Cinco')")
-        Exportar(New LorviVel.Ctrl043, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2"
-                                           Hallar(F, "TextBox2").Text = "2"
-                                       End Sub, {"Grupo Dos", "Perfil Cinco"}, {"Grupo Uno", "Grupo Tres"})
+        Exportar(New LorviVel.Ctrl043, Desde_Hasta("2", "2"), {"Grupo Dos", "Perfil Cinco"}, {"Grupo Uno", "Grupo Tres"})
     End Sub
 
     <Fact>
@@ -35,10 +32,7 @@ Public Class InformesTests
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "insert into FPrf (xSite, xPrf, xName, xActiveDoors, xH01) values (1, 1, 'Perfil Uno', '', ''), (1, 2, 'Perfil Dos', '01', 'H07'), (1, 3, 'Perfil Tres', '', '')")
         Ejecutar(Base, "insert into FDoor (xSite, xDoor, xDescription) values (1, 2, 'Puerta')")
-        Exportar(New LorviVel.Ctrl072, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2"
-                                           Hallar(F, "TextBox2").Text = "2"
-                                       End Sub, {"Perfil Dos", "H07"}, {"Perfil Uno", "Perfil Tres"})
+        Exportar(New LorviVel.Ctrl072, Desde_Hasta("2", "2"), {"Perfil Dos", "H07"}, {"Perfil Uno", "Perfil Tres"})
     End Sub
 
     <Fact>
@@ -51,10 +45,7 @@ Public Class InformesTests
         Ejecutar(Base, "insert into FDoor (xSite, xDoor, xDescription, xType) values (1, 1, 'Puerta Uno', '001'), (1, 2, 'Puerta Dos', '001'), (1, 3, 'Puerta Tres', '001')")
         Ejecutar(Base, "insert into FInput (xSite, xDoor, xInput, xTag) values (1, 1, 1, 11), (1, 2, 3, 12), (1, 3, 1, 13)")
         Ejecutar(Base, "insert into FTag (xTag, xName) values (11, 'Titular Once'), (12, 'Titular Doce'), (13, 'Titular Trece')")
-        Exportar(New LorviVel.Ctrl015, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2"
-                                           Hallar(F, "TextBox2").Text = "2"
-                                       End Sub, {"Puerta Dos", "Titular Doce"}, {"Puerta Uno", "Titular Once", "Puerta Tres", "Titular Trece"})
+        Exportar(New LorviVel.Ctrl015, Desde_Hasta("2", "2"), {"Puerta Dos", "Titular Doce"}, {"Puerta Uno", "Titular Once", "Puerta Tres", "Titular Trece"})
     End Sub
 
     <Fact>
@@ -67,10 +58,7 @@ Public Class InformesTests
         Ejecutar(Base, "insert into FRelOut (xSite, xTag, xCardOut, xNbOut) values (1, 11, 1, 0), (1, 12, 2, 3), (1, 13, 1, 0)")
         Ejecutar(Base, "insert into FTag (xTag, xName) values (11, 'Titular Once'), (12, 'Titular Doce'), (13, 'Titular Trece')")
         Ejecutar(Base, "insert into FDoor (xSite, xDoor, xDescription) values (1, 2, 'Puerta Dos')")
-        Exportar(New LorviVel.Ctrl071, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "12"
-                                           Hallar(F, "TextBox2").Text = "12"
-                                       End Sub, {"Titular Doce", "Puerta Dos"}, {"Titular Once", "Titular Trece"})
+        Exportar(New LorviVel.Ctrl071, Desde_Hasta("12", "12"), {"Titular Doce", "Puerta Dos"}, {"Titular Once", "Titular Trece"})
     End Sub
 
     <Fact>
@@ -82,10 +70,7 @@ Public Class InformesTests
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "update FHour set xHour = 'H02Turno Dos', xHourI1 = 800, xHourF1 = 1400, xDayOk = '1111100' where xSite = 1 and xHour like 'H02%'")
         Ejecutar(Base, "update FHour set xHour = 'H04Turno Cuatro', xHourI1 = 1500, xHourF1 = 2200, xDayOk = '1111100' where xSite = 1 and xHour like 'H04%'")
-        Exportar(New LorviVel.Ctrl013, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2"
-                                           Hallar(F, "TextBox2").Text = "3"
-                                       End Sub, {"Turno Dos", "08:00"}, {"Turno Cuatro", "22:00"})
+        Exportar(New LorviVel.Ctrl013, Desde_Hasta("2", "3"), {"Turno Dos", "08:00"}, {"Turno Cuatro", "22:00"})
     End Sub
 
     <Fact>
@@ -96,10 +81,7 @@ Public Class InformesTests
     Public Shared Sub Puertas()
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "insert into FDoor (xSite, xDoor, xDescription, xType, xProtection, xIO) values (1, 1, 'Puerta Uno', '001', '0', ''), (1, 2, 'Puerta Dos', '001', '0', 'E'), (1, 3, 'Puerta Tres', '001', '0', '')")
-        Exportar(New LorviVel.Ctrl010, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2"
-                                           Hallar(F, "TextBox2").Text = "2"
-                                       End Sub, {"Puerta Dos"}, {"Puerta Uno", "Puerta Tres"})
+        Exportar(New LorviVel.Ctrl010, Desde_Hasta("2", "2"), {"Puerta Dos"}, {"Puerta Uno", "Puerta Tres"})
     End Sub
 
     <Fact>
@@ -134,10 +116,7 @@ Public Class InformesTests
     Public Shared Sub Matriculas()
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "insert into FTag (xTag, xName, xId, xPlate) values (11, 'Titular Once', '0000000B', '1111AAA'), (12, 'Titular Doce', '0000000C', '2222BBB'), (13, 'Titular Trece', '0000000D', '3333CCC')")
-        Exportar(New LorviVel.Ctrl078, Sub(F)
-                                           Hallar(F, "TextBox1").Text = "2000"
-                                           Hallar(F, "TextBox2").Text = "2999"
-                                       End Sub, {"2222BBB", "Titular Doce"}, {"1111AAA", "3333CCC", "Titular Once"})
+        Exportar(New LorviVel.Ctrl078, Desde_Hasta("2000", "2999"), {"2222BBB", "Titular Doce"}, {"1111AAA", "3333CCC", "Titular Once"})
     End Sub
 
     <Fact>
@@ -215,6 +194,14 @@ Public Class InformesTests
                                        End Sub, {"Titular Once", "Puerta Dos"}, {"Titular Doce"}, "ComboImpre", "btnImprimirOk")
     End Sub
 
+    ''' <summary>The filter of most reports: from TextBox1 to TextBox2.</summary>
+    Private Shared Function Desde_Hasta(ByVal Desde As String, ByVal Hasta As String) As Action(Of Form)
+        Return Sub(F)
+                   Hallar(F, "TextBox1").Text = Desde
+                   Hallar(F, "TextBox2").Text = Hasta
+               End Sub
+    End Function
+
     ''' <summary>
     ''' Shows the report form as Lanzador does; once shown, for each item of the type combo, Filtro
     ''' sets the filter (and opens the export panel where there is one), the item is chosen and the
@@ -226,15 +213,12 @@ Public Class InformesTests
                                 Optional ByVal Tipos As String = "ComboBox1", Optional ByVal Boton As String = "Command1")
         Using Guia As New Conductor(Function(F)
                                         If F IsNot Informe Then Return False
-                                        ' Outside the timer's tick, so that the next ticks answer the message boxes.
-                                        F.BeginInvoke(Sub()
-                                                          For I As Integer = 0 To 2
-                                                              Filtro(F)
-                                                              CType(Hallar(F, Tipos), ComboBox).SelectedIndex = I
-                                                              CType(Hallar(F, Boton), Button).PerformClick()
-                                                          Next
-                                                          F.Close()
-                                                      End Sub)
+                                        For I As Integer = 0 To 2
+                                            Filtro(F)
+                                            CType(Hallar(F, Tipos), ComboBox).SelectedIndex = I
+                                            CType(Hallar(F, Boton), Button).PerformClick()
+                                        Next
+                                        F.Close()
                                         Return True
                                     End Function)
             Informe.ShowDialog()
