@@ -161,6 +161,8 @@ Public Class InformesTests
                                            CType(Hallar(F, "Command3"), Button).PerformClick()
                                            CType(Hallar(F, "Button8"), Button).PerformClick()
                                        End Sub, {"Titular Doce"}, {"Titular Once"}, "ComboImpre", "btnImprimirOk")
+        ' 09:00 to 17:00: the hours column of the .xls reads 8,00.
+        Assert.Contains(vbTab & "8,00", File.ReadAllText(Directory.GetFiles("C:/LANRAREX/Temp", "*.xls").Single(), Encoding.Default))
     End Sub
 
     <Fact>

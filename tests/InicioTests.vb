@@ -10,15 +10,22 @@ Public Class InicioTests
     ''' Shows the main window, answering the start's dialogs: the default installation, then each
     ''' code given in turn to the login until the last. Runs inside En_Proceso: Ctrl001_Load reads
     ''' the command line. The message boxes met are kept in Mensajes. The window is the default
-    ''' instance (My.Forms.Ctrl001), which the panel jobs reach as Ctrl001.
+    ''' instance (My.Forms.Ctrl001), which the panel jobs reach as Ctrl001. The installation
+    ''' choice's title, column heading and default installation are kept in Eleccion.
     ''' </summary>
     Friend Shared Mensajes As New List(Of String)
+    Friend Shared Eleccion As New List(Of String)
 
     Friend Shared Function Arrancar(ByVal ParamArray Codigos() As String) As Ctrl001
         Dim Principal As Ctrl001 = LorviVel.My.MyProject.Forms.Ctrl001
         Dim Intento As Integer = 0
         Using Guia As New Conductor(Function(F)
-                                        If TypeOf F Is Ctrl046 Then CType(F, Ctrl046).cmdOk.PerformClick() : Return True
+                                        If TypeOf F Is Ctrl046 Then
+                                            Dim Lista As DataGridView = CType(F, Ctrl046).DataGrid1
+                                            Eleccion.AddRange({F.Text, Lista.Columns(0).HeaderText, CStr(Lista.Rows(0).Cells(0).Value)})
+                                            CType(F, Ctrl046).cmdOk.PerformClick()
+                                            Return True
+                                        End If
                                         If TypeOf F Is Ctrl002 Then
                                             CType(F, Ctrl002).txtPassword.Text = Codigos(Intento)
                                             Intento += 1
@@ -40,9 +47,10 @@ Public Class InicioTests
     End Sub
 
     ' A wrong code is refused with Ctrl002's message and the login stays open; the right one then
-    ' logs operator 0 in.
+    ' logs operator 0 in. The installation choice, shown before any setting exists, has its texts.
     Public Shared Sub Arranque_Operador_0()
         Dim Principal As Ctrl001 = Arrancar("999", "000")
+        Assert.DoesNotContain("", Eleccion)
         Assert.Contains(LorviVel.LorviVel.Mensaje("Ctrl002", 1), Mensajes)
         Assert.True(LorviVel.LorviVel.LoginSucceeded)
         Assert.Equal("M101", LorviVel.LorviVel.Usuario_Aplicacion)

@@ -23,7 +23,8 @@ Public Class MenuTests
     End Sub
 
     ' MUG: Ctrl005 saves language, intervals, link type and plates; Cargar_Parametros reads them
-    ' back, the menu gains the plate rows (MCM, MIS), and the form shows the saved values again.
+    ' back, the menu gains the plate rows (MCM, MIS) with every node's text in the new language,
+    ' and the form shows the saved values again.
     <Fact>
     Public Sub MUG_Ctrl005_saves_the_settings_that_Cargar_Parametros_and_the_menu_read_back()
         Nueva_Carpeta()
@@ -53,6 +54,7 @@ Public Class MenuTests
         Assert.True(LorviVel.LorviVel.SW_MATRICULAS)
         Assert.Contains("MCM", Codigos(Principal))
         Assert.Contains("MIS", Codigos(Principal))
+        Assert.DoesNotContain("", Nodos(Principal.Tvw1.Nodes).Select(Function(N) N.Text))
         Dim Leido As String = ""
         Using Guia As New Conductor(Function(F)
                                         If Not TypeOf F Is LorviVel.Ctrl005 Then Return False
@@ -68,7 +70,8 @@ Public Class MenuTests
     End Sub
 
     ' MUU: an account typed into Ctrl004's third column (level 2) logs in at the next start, and
-    ' its menu lacks what Crea_Menu hides from level 2.
+    ' its menu lacks what Crea_Menu hides from level 2; the accounts left unused don't take an
+    ' empty code.
     <Fact>
     Public Sub MUU_a_new_level_2_operator_logs_in_with_the_level_2_menu()
         Nueva_Carpeta()
@@ -91,7 +94,8 @@ Public Class MenuTests
     End Sub
 
     Public Shared Sub Entrada_Operador()
-        Dim Principal As LorviVel.Ctrl001 = InicioTests.Arrancar("EVA2")
+        Dim Principal As LorviVel.Ctrl001 = InicioTests.Arrancar("", "EVA2")
+        Assert.Contains(LorviVel.LorviVel.Mensaje("Ctrl002", 1), InicioTests.Mensajes)
         Assert.Equal("M301", LorviVel.LorviVel.Usuario_Aplicacion)
         Assert.Contains("MTR", Codigos(Principal))
         For Each Oculto As String In {"MUU", "MUG", "MAU", "MUB", "MCE"}
@@ -149,20 +153,22 @@ Public Class MenuTests
         Assert.Equal({"12 Jose Perez 12ABFFFF 3", "13 Ana FFFFFFFF 1"}, Titulares)
     End Sub
 
-    ' MAG and MAR: Ctrl023 copies the configuration tables into a new .mdb; Ctrl024 puts that
-    ' copy back over the tables changed since.
+    ' MAG and MAR: Ctrl023 refuses to export onto the working database, then copies the
+    ' configuration tables into a new .mdb; Ctrl024 puts that copy back over the tables changed since.
     <Fact>
     Public Sub MAG_MAR_Ctrl023_exports_the_configuration_and_Ctrl024_imports_it_back()
         Preparar_Base()
         Ejecutar("DatsysNet.mdb", "Insert into FTag (xTag, xName) values (12, 'Jose')")
         Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Acme' where xCode = 3")
         Using Operador As New Conductor()
-            Using Exportar As New LorviVel.Ctrl023
-                Exportar.Show()
-                Application.DoEvents()
-                Hallar(Exportar, "TextBox1").Text = "copia.mdb"
-                Pulsar(Exportar, "Command1")
-            End Using
+            For Each Destino As String In {"DatsysNet.mdb", "copia.mdb"}
+                Using Exportar As New LorviVel.Ctrl023
+                    Exportar.Show()
+                    Application.DoEvents()
+                    Hallar(Exportar, "TextBox1").Text = Destino
+                    Pulsar(Exportar, "Command1")
+                End Using
+            Next
             Assert.Equal("Jose", CStr(Tabla("copia.mdb", "Select xName from FTag").Rows(0)!xName))
             Ejecutar("DatsysNet.mdb", "Delete from FTag")
             Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Otra' where xCode = 3")
@@ -172,7 +178,7 @@ Public Class MenuTests
                 Hallar(Importar, "TextBox1").Text = "copia.mdb"
                 Pulsar(Importar, "Command1")
             End Using
-            Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl023", 24), LorviVel.LorviVel.Mensaje("Ctrl024", 3)}, Operador.Mensajes)
+            Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl023", 25), LorviVel.LorviVel.Mensaje("Ctrl023", 24), LorviVel.LorviVel.Mensaje("Ctrl024", 3)}, Operador.Mensajes)
         End Using
         Assert.Equal("Jose", CStr(Tabla("DatsysNet.mdb", "Select xName from FTag where xTag = 12").Rows(0)!xName))
         Assert.Equal("Acme", CStr(Tabla("DatsysNet.mdb", "Select xText1 from FConfig where xCode = 3").Rows(0)!xText1))
@@ -248,7 +254,8 @@ Public Class MenuTests
     End Sub
 
     ' MTR: Ctrl018 lists the movements the filters select, appends newer ones on its timer, shows
-    ' the cardholder of a row, and saves the pop-up and sound settings in FConfig 50.
+    ' the cardholder of a row, and saves the pop-up and sound settings in FConfig 50 (a new
+    ' installation's shows the photo for 5 seconds).
     <Fact>
     Public Sub MTR_Ctrl018_searches_refreshes_shows_the_cardholder_and_saves_the_pop_up_settings()
         Nueva_Carpeta()
@@ -286,6 +293,7 @@ Public Class MenuTests
                 Assert.True(Hallar(Visor, "Panel1").Visible)
                 Assert.EndsWith("Ana", Hallar(Visor, "Label12").Text)
                 Pulsar(Visor, "Button4")
+                Assert.Equal(5, DirectCast(Hallar(Visor, "ComboBox9"), ComboBox).SelectedIndex)
                 DirectCast(Hallar(Visor, "ComboBox9"), ComboBox).SelectedIndex = 7
                 Hallar(Visor, "TextBox1").Text = "C:\LANRAREX\ok.wav"
                 DirectCast(Hallar(Visor, "chkVideoVisible"), CheckBox).Checked = True

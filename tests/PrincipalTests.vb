@@ -28,7 +28,8 @@ Public Class PrincipalTests
     Public Sub Connect_reads_the_panel_log_into_FMvtos_and_shows_the_panel_in_the_grid()
         Preparar_Base()
         Ejecutar(BASE_DATOS, "Update FConfig set xVal2 = 1 where xCode = 3")
-        Ejecutar(BASE_DATOS, "Update FConfig set xText2 = 'S' where xCode = 50")
+        ' Pop-up on, with a display time of 0: LOG-EV1Pop ends at the first file, leaving them in Mvtos.
+        Ejecutar(BASE_DATOS, "Update FConfig set xVal1 = 0, xText2 = 'S' where xCode = 50")
         Dim Manana As Date = Today.AddDays(1).AddHours(10)
         Using Central As New CentralSimulada
             Grabar(512, Registro(Manana, 1, 25, 3) & Registro(Manana.AddMinutes(1), 2, 40, 4) & New String(Chr(&HFA), 50))

@@ -426,16 +426,16 @@ L0:
         Label14.Text = Mensaje("Ctrl063", 21) & ":" 'numero del registro
 
         Label1.Text = Cargar_Idioma(Me.Name, "Label1(0)") 'tipo de puerta
-        Label2.Text = Cargar_Idioma(Me.Name, "Label1(1)") 'Interface
+        Label2.Text = Cargar_Idioma(Me.Name, "Label1(1)") 'puerta
         Label3.Text = Cargar_Idioma(Me.Name, "Frame1") 'opciones disponibles
         Label5.Text = Cargar_Idioma(Me.Name, "Frame2") 'opciones de apertura
         Label7.Text = Cargar_Idioma(Me.Name, "Frame3") 'detecctor de puerta facilitydors
         Label11.Text = Cargar_Idioma(Me.Name, "Label1(2)") 'entrada
         Label20.Text = Cargar_Idioma(Me.Name, "Label20") 'Preferencia entrada
-        Label12.Text = Cargar_Idioma(Me.Name, "Label12") 'sensor de puerta
-        Label15.Text = Cargar_Idioma(Me.Name, "Label15") 'Tiempo de apertura
-        Label13.Text = Cargar_Idioma(Me.Name, "Label13") 'Abrir puer. 
-        Label16.Text = Cargar_Idioma(Me.Name, "Label16") 'despues del acceso.
+        Label12.Text = Cargar_Idioma(Me.Name, "Label12") 'descripcion
+        Label15.Text = Cargar_Idioma(Me.Name, "Label15") 'grabador de video
+        Label13.Text = Cargar_Idioma(Me.Name, "Label13") 'numero de camara
+        Label16.Text = Cargar_Idioma(Me.Name, "Label16") 'segundos antes / despues
         chkLector.Text = Cargar_Idioma(Me.Name, "chkLector") 'añadir lector asociado
         Label17.Text = Cargar_Idioma(Me.Name, "Label17") 'direccion ip
         Label18.Text = Cargar_Idioma(Me.Name, "Label18") 'codigo de centro

@@ -1197,7 +1197,7 @@ Error_Crear_Txt:
             hoja1.Range("D" & Posicion_Linea).NumberFormat = "0"
 
             hoja1.Range("E" & Posicion_Linea).Value = Trim(Validar(DataGrid1.Item(4, I).Value))
-            hoja1.Range("E" & Posicion_Linea).NumberFormat = "0,00"
+            hoja1.Range("E" & Posicion_Linea).NumberFormat = "0.00"
 
 
         Next

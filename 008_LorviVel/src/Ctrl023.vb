@@ -106,29 +106,29 @@ Friend Class Ctrl023
         ' it reaches one of its exits.
         Deshabilitar_Botones()
 
-        ' Kill raises an error when a file does not exist; Resume Next lets a first export
-        ' proceed.
-        On Error Resume Next
-        Kill(TextBox1.Text)
-        ' ADOX Create fails if the file already exists, so the scratch file must be deleted first.
-        Kill("Memsys.mdb")
-
-        On Error GoTo Error_Conexion
-
-        Dim Catalogo
-        Catalogo = CreateObject("ADOX.Catalog")
-        ' Engine Type=5 makes a Jet 4.0 format file. The relative name resolves against the
-        ' current directory.
-        Catalogo.Create("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Engine Type=5;Data Source=Memsys.mdb")
-        Catalogo = Nothing
-        Dim Base As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=Memsys.mdb")
-
         If Trim(TextBox1.Text) <> "" Then
             ' Exporting onto the working database itself is refused and goes straight to the
             ' failure message.
             If UCase(TextBox1.Text) = UCase(BASE_DATOS) Then
                 GoTo Error_Archivo
             End If
+            ' Kill raises an error when a file does not exist; Resume Next lets a first export
+            ' proceed.
+            On Error Resume Next
+            Kill(TextBox1.Text)
+            ' ADOX Create fails if the file already exists, so the scratch file must be deleted first.
+            Kill("Memsys.mdb")
+
+            On Error GoTo Error_Conexion
+
+            Dim Catalogo
+            Catalogo = CreateObject("ADOX.Catalog")
+            ' Engine Type=5 makes a Jet 4.0 format file. The relative name resolves against the
+            ' current directory.
+            Catalogo.Create("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Engine Type=5;Data Source=Memsys.mdb")
+            Catalogo = Nothing
+            Dim Base As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=Memsys.mdb")
+
             Reloj(Me)
             Barra1.Minimum = 0
             ' Maximum must stay at least the highest Paso value; some tables share a step, so 18

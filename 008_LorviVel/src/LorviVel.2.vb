@@ -37,14 +37,14 @@ Partial Module LorviVel
     ''' The FConfig rows the program reads, each written only when missing, with the values that
     ''' the readers take when a row is absent: language 3 (the language of the shipped texts),
     ''' 10 seconds for the grid refresh and the panel polling (a zero timer interval throws),
-    ''' link type USBHID, pop-up, photo, video and plates off.
+    ''' link type USBHID, 5 seconds for the photo pop-up, pop-up, photo, video and plates off.
     ''' </summary>
     Public Sub Crear_Registros_Defecto()
 
         Dim Conex As New OleDbConnection(CONEXIONMDB)
         Dim Instruccion As OleDbCommand
         Dim Codigos() As Integer = {1, 2, 3, 4, 50, 105, 106}
-        Dim Val1() As Double = {3, 0, 10, 0, 0, 0, 0}
+        Dim Val1() As Double = {3, 0, 10, 0, 5, 0, 0}
         Dim Val2() As Double = {0, 0, 10, 0, 0, 0, 0}
         Dim Text1() As String = {"", "", "", "", "", "USBHID", ""}
         Dim I As Integer

@@ -9,6 +9,7 @@
 #include <string.h>
 #include <strings.h>
 #include <time.h>
+#include <unistd.h>
 
 /* A Windows path: backslashes become slashes, as MONO_IOMAP=all does for the managed code. */
 static char *unix_path(const char *file)
@@ -157,20 +158,24 @@ static int written(int ok, char *app, char *key, char *value, char *file)
 
 int WritePrivateProfileStringA(char *app, char *key, char *value, char *file)
 {
-    char *text, *path;
+    char *text, *path, tmp[4096];
     struct place at;
     size_t len;
     FILE *f;
+    int ok;
     if (!app || !file) return written(0, app, key, value, file);
     text = load(file);
     if (!text && (!key || !value)) return written(1, app, key, value, file);
     if (!text) text = strdup("");
     find(text, app, key, &at);
     len = strlen(text);
+    /* The new content goes to a file beside the old one, then takes its place: a reader sees
+       the old file or the new one, never one half written. */
     path = unix_path(file);
-    f = fopen(path, "wb");
-    free(path);
+    snprintf(tmp, sizeof tmp, "%s.%d.tmp", path, (int)getpid());
+    f = fopen(tmp, "wb");
     if (!f) {
+        free(path);
         free(text);
         return written(0, app, key, value, file);
     }
@@ -191,9 +196,11 @@ int WritePrivateProfileStringA(char *app, char *key, char *value, char *file)
         fprintf(f, "%s=%s\r\n", key, value);
         fputs(text + ins, f);
     }
-    fclose(f);
+    ok = fclose(f) == 0 && rename(tmp, path) == 0;
+    if (!ok) remove(tmp);
+    free(path);
     free(text);
-    return written(1, app, key, value, file);
+    return written(ok, app, key, value, file);
 }
 
 /* The section's lines, each ended by a NUL, and one more NUL at the end. */
