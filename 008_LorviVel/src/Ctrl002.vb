@@ -38,7 +38,8 @@ Friend Class Ctrl002
         x = If(Ds.Tables(0).Columns.Contains("xPwd"), "x", "")
 
         For Each Fila In Ds.Tables(0).Select("", x & "Number")
-            If Desencriptar(Trim(Validar(Fila(x & "Pwd")))) <> "" And Desencriptar(Trim(Validar(Fila(x & "Pwd")))) = UCase(Trim(txtPassword.Text)) Then
+            Dim Codigo As String = Desencriptar(Trim(Validar(Fila(x & "Pwd"))))
+            If Codigo <> "" And Codigo = UCase(Trim(txtPassword.Text)) Then
                 Numero = Valor(Fila(x & "Number"))
                 Nivel_Usuario = Valor(Desencriptar(Trim(Validar(Fila(x & "Lebel")))))
                 Usuario_Aplicacion = "M" & (Nivel_Usuario + 1) & Format((Numero Mod 10) + 1, "00")
