@@ -22,6 +22,16 @@ Public Class MenuTests
         DirectCast(Hallar(Formulario, Boton), Button).PerformClick()
     End Sub
 
+    ''' <summary>Shows a file form (Ctrl023, Ctrl024, Ctrl059), types the file's name and presses Command1.</summary>
+    Private Shared Sub Con_Archivo(ByVal Formulario As Form, ByVal Archivo As String)
+        Using Formulario
+            Formulario.Show()
+            Application.DoEvents()
+            Hallar(Formulario, "TextBox1").Text = Archivo
+            Pulsar(Formulario, "Command1")
+        End Using
+    End Sub
+
     ' MUG: Ctrl005 saves language, intervals, link type and plates; Cargar_Parametros reads them
     ' back, the menu gains the plate rows (MCM, MIS) with every node's text in the new language,
     ' and the form shows the saved values again.
@@ -137,12 +147,7 @@ Public Class MenuTests
         Dim Tras_Mal As Integer
         Using Operador As New Conductor()
             For Each Archivo As String In {"mal.txt", "bien.txt"}
-                Using Importar As New LorviVel.Ctrl059
-                    Importar.Show()
-                    Application.DoEvents()
-                    Hallar(Importar, "TextBox1").Text = Archivo
-                    Pulsar(Importar, "Command1")
-                End Using
+                Con_Archivo(New LorviVel.Ctrl059, Archivo)
                 If Archivo = "mal.txt" Then Tras_Mal = Tabla("DatsysNet.mdb", "Select * from FTag").Rows.Count
             Next
             Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl059", 101), LorviVel.LorviVel.Mensaje("Ctrl059", 3)}, Operador.Mensajes)
@@ -162,22 +167,12 @@ Public Class MenuTests
         Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Acme' where xCode = 3")
         Using Operador As New Conductor()
             For Each Destino As String In {"DatsysNet.mdb", "copia.mdb"}
-                Using Exportar As New LorviVel.Ctrl023
-                    Exportar.Show()
-                    Application.DoEvents()
-                    Hallar(Exportar, "TextBox1").Text = Destino
-                    Pulsar(Exportar, "Command1")
-                End Using
+                Con_Archivo(New LorviVel.Ctrl023, Destino)
             Next
             Assert.Equal("Jose", CStr(Tabla("copia.mdb", "Select xName from FTag").Rows(0)!xName))
             Ejecutar("DatsysNet.mdb", "Delete from FTag")
             Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Otra' where xCode = 3")
-            Using Importar As New LorviVel.Ctrl024
-                Importar.Show()
-                Application.DoEvents()
-                Hallar(Importar, "TextBox1").Text = "copia.mdb"
-                Pulsar(Importar, "Command1")
-            End Using
+            Con_Archivo(New LorviVel.Ctrl024, "copia.mdb")
             Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl023", 25), LorviVel.LorviVel.Mensaje("Ctrl023", 24), LorviVel.LorviVel.Mensaje("Ctrl024", 3)}, Operador.Mensajes)
         End Using
         Assert.Equal("Jose", CStr(Tabla("DatsysNet.mdb", "Select xName from FTag where xTag = 12").Rows(0)!xName))
