@@ -3,7 +3,7 @@ Imports LorviVel.LorviVel
 Imports LorviVel.LorviVelF
 
 ''' <summary>
-''' Issue 10: the menu editors that send their section to the panels (the stand-in of
+''' The menu editors that send their section to the panels (the stand-in of
 ''' CentralSimulada), each checked by the bytes the panel then holds, read back with Leer_Bloque as
 ''' the program reads them, and by the rows the database got. Each runs in its own process
 ''' (En_Proceso): the program keeps its panel connections in module fields.

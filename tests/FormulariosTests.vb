@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports LorviVel
 
 ''' <summary>
-''' The forms of issue 8, each opened as Ctrl001.Lanzador opens it: Ctrl009 cardholders, Ctrl065
+''' Forms, each opened as Ctrl001.Lanzador opens it: Ctrl009 cardholders, Ctrl065
 ''' sites, Ctrl018 movements, and Ctrl006's Enter walk.
 ''' </summary>
 Public Class FormulariosTests

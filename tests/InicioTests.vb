@@ -1,7 +1,7 @@
 Imports LorviVel
 
 ''' <summary>
-''' JOBS S1: the program's start, as Ctrl001_Load runs it: installation choice (Ctrl046), the
+''' The program's start, as Ctrl001_Load runs it: installation choice (Ctrl046), the
 ''' database built from softsys, the default operator, the login (Ctrl002) and the menu tree.
 ''' </summary>
 Public Class InicioTests

@@ -2,7 +2,7 @@ Imports System.Data
 Imports System.Reflection
 
 ''' <summary>
-''' Menu jobs that work on the database and on files (issue 9): settings, operators, deletions,
+''' Menu jobs that work on the database and on files: settings, operators, deletions,
 ''' imports, configuration copies, the database rebuild, recorders, doors and the movements viewer,
 ''' each opened as the main window's menu opens it. Jobs that run Ctrl001 run in a process of their
 ''' own (En_Proceso); the others open their form here on the database the start leaves.

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports LANRAREXPop
 
 ''' <summary>
-''' LOG-EV1Pop (JOBS P1, P2): the event files that LorviVel's Leer_Movimientos writes into Mvtos while
+''' LOG-EV1Pop: the event files that LorviVel's Leer_Movimientos writes into Mvtos while
 ''' it reads a panel's log are shown by the pop-up's AllaDor, with the recorded video where the door
 ''' has it, and archived to Mvtos\Cop. Each runs in a process of its own (En_Proceso): the pop-up is
 ''' a form, and a display time of 0 ends its program.
@@ -67,7 +67,7 @@ Public Class PopUpTests
     End Function
 
     ''' <summary>
-    ''' JOBS P2: with video on (the event file's Video "S", which Leer_Movimientos writes when FConfig
+    ''' With video on (the event file's Video "S", which Leer_Movimientos writes when FConfig
     ''' 50 xText14 is "S"), an event at a door with a recorder of type 0 opens AllaDor3 inside the
     ''' pop-up's right edge, replaying from the recorder (the stand-in Recorder.exe), and closes it
     ''' with the event.

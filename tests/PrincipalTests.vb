@@ -3,9 +3,9 @@ Imports LorviVel.LorviVel
 Imports LorviVel.LorviVelF
 
 ''' <summary>
-''' JOBS S2-S6, MCE, MCI: the main window's panel jobs against the panel stand-in. The folder, the
-''' database and the stand-in are made here; the main window runs in its own process (En_Proceso),
-''' which inherits the folder.
+''' The main window's panel jobs, export (MCE) and import (MCI), against the panel stand-in. The
+''' folder, the database and the stand-in are made here; the main window runs in its own process
+''' (En_Proceso), which inherits the folder.
 ''' </summary>
 Public Class PrincipalTests
 

@@ -2,7 +2,7 @@ Imports System.Data
 Imports Upgrade.My.MyProject
 
 ''' <summary>
-''' The Upgrade tool (JOBS U1-U3), started as its start does: Upgrade1, the default instance, on the
+''' The Upgrade tool, started as its start does: Upgrade1, the default instance, on the
 ''' installation in the working folder. Each runs in a process of its own (En_Proceso): Upgrade2
 ''' ends the program when the login fails.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports LorviVel
 
 ''' <summary>
-''' JOBS, live and recorded video, one test a viewer type: a recorder set up in Ctrl070 (MAW) with
+''' Live and recorded video, one test a viewer type: a recorder set up in Ctrl070 (MAW) with
 ''' its model, a door with that recorder's camera 2 (1 s before the event, 2 s after) and a
 ''' movement at that door. A camera node of Ctrl069 (MAK) opens the live viewer of the model's
 ''' type and M6 closes it; the movement's video cell in Ctrl018 (MTR) opens the recorded-video
