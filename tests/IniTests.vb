@@ -1,7 +1,7 @@
 Public Class IniTests
 
     ' GrabaINI writes through the kernel32 Declares and LeeINI reads back through them (both in
-    ' module LorviVel, 009_Upgrade/src/LorviVel.vb, served by stubs/kernel32): the value comes
+    ' module LorviVel, Upgrade/src/LorviVel.vb, served by stubs/kernel32): the value comes
     ' back whole, accents included, and a key that isn't there gives the default.
     <Fact>
     Public Sub GrabaINI_value_comes_back_through_LeeINI()

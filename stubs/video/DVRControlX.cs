@@ -4,7 +4,7 @@
 // where no COM object is attached. It draws nothing. It keeps the device and channel it is set
 // up with and answers the times from the clock: the device's clock is this machine's, and a
 // playback runs from its start time at the clock's pace and stays at its stop time. Times are
-// seconds since 1970. Compiled into 001_AxDVRControlXLib.
+// seconds since 1970. Compiled into AxDVRControlXLib.
 using System;
 
 namespace DVRControlXLib

@@ -3,7 +3,7 @@
 // neither the control nor the recorder, so AxDrareRix.AxipropsapiCtrl takes this class where no
 // COM object is attached. It draws nothing. It keeps the recorder and camera it is told and
 // answers the time of the frame it would show from the clock: live, now; in playback, the start
-// it was given plus the time played since, until Close stops it. Compiled into 004_DrareRix.
+// it was given plus the time played since, until Close stops it. Compiled into DrareRix.
 using System;
 using System.Globalization;
 using System.Text.RegularExpressions;

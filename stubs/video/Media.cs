@@ -4,7 +4,7 @@
 // attached. It draws nothing. It keeps the recorder, camera and session it is told; the time of
 // the frame it would show comes from the recorder it plays from, which is the recorder stand-in
 // (stubs/recorder) here: live, the recorder's clock; in playback, where the recorder has got to
-// in the session that playbackctrl.cgi moves. Compiled into 002_AxMEDIALib.
+// in the session that playbackctrl.cgi moves. Compiled into AxMEDIALib.
 using System;
 using System.IO;
 using System.Net;

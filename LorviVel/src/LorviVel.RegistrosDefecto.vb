@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 
 ''' <summary>
-''' Members of the shared module LorviVel (009_Upgrade/src/LorviVel.vb) that only this program
+''' Members of the shared module LorviVel (Upgrade/src/LorviVel.vb) that only this program
 ''' uses: the unattended export/import globals, the default records made at start, the GMT table
 ''' of the video forms and the recorder time stamp.
 ''' </summary>
