@@ -39,7 +39,7 @@ Partial Class Ctrl018
         Label17.Text = Cargar_Idioma("Ctrl063", "label2(0)")
         M1.Text = Cargar_Idioma(Me.Name, "M1")
 
-        ' The photo and video pop-ups are LOG-EV1Pop's now (Cargar_PopUp), so their panels stay
+        ' The photo and video pop-ups are LOG-EV1Pop's (Cargar_PopUp), so their panels stay
         ' hidden. The form keeps the width of the grid; the two dialog panels open over its centre.
         PanelFoto.Visible = False
         Panel3.Visible = False

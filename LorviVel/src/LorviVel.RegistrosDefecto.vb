@@ -12,8 +12,8 @@ Partial Module LorviVel
     Public COD_IMPOREXPOR_AUTOMATICA As String      'codigo de empresa de la linea de comandos
 
     ''' <summary>
-    ''' Site 1 is created when FSites has no row, so the site grid and the panel jobs have a site
-    ''' to work on.
+    ''' Site 1 is created when FSites has no row, so the site grid and the panel operations have
+    ''' a site to work on.
     ''' </summary>
     Public Sub Crear_Registro_Sitio()
 
