@@ -29,19 +29,19 @@ Friend Class Ctrl002
         Dim Ds As New DataSet
         Dim Fila As DataRow
         Dim Numero As Integer
-        Dim x As String
+        Dim Prefijo As String
 
         Db.Open()
         Adaptador = New OleDbDataAdapter("Select * from FUser", Db)
         Adaptador.Fill(Ds)
         Db.Close()
-        x = If(Ds.Tables(0).Columns.Contains("xPwd"), "x", "")
+        Prefijo = If(Ds.Tables(0).Columns.Contains("xPwd"), "x", "")
 
-        For Each Fila In Ds.Tables(0).Select("", x & "Number")
-            Dim Codigo As String = Desencriptar(Trim(Validar(Fila(x & "Pwd"))))
+        For Each Fila In Ds.Tables(0).Select("", Prefijo & "Number")
+            Dim Codigo As String = Desencriptar(Trim(Validar(Fila(Prefijo & "Pwd"))))
             If Codigo <> "" And Codigo = UCase(Trim(txtPassword.Text)) Then
-                Numero = Valor(Fila(x & "Number"))
-                Nivel_Usuario = Valor(Desencriptar(Trim(Validar(Fila(x & "Lebel")))))
+                Numero = Valor(Fila(Prefijo & "Number"))
+                Nivel_Usuario = Valor(Desencriptar(Trim(Validar(Fila(Prefijo & "Lebel")))))
                 Usuario_Aplicacion = "M" & (Nivel_Usuario + 1) & Format((Numero Mod 10) + 1, "00")
                 LoginSucceeded = True
                 Me.Close()

@@ -93,27 +93,27 @@ Namespace Global.System.Data.OleDb
             If M.Success Then Return Copiar_Tabla(Orden, M.Groups(3).Value, M.Groups(2).Value, M.Groups(1).Value, True)
             M = Regex.Match(Sql, "^\s*Insert\s+Into\s+(\w+)\s+In\s+('[^']*'|\S+)\s+Select\s+\*\s+From\s+(\w+)\s*$", RegexOptions.IgnoreCase)
             If M.Success Then Return Copiar_Tabla(Orden, M.Groups(3).Value, M.Groups(2).Value, M.Groups(1).Value, False)
-            Using Sqlite As SqliteCommand = Orden.Orden_Sqlite(Traducir(Sql))
-                Return Sqlite.ExecuteNonQuery()
+            Using Comando As SqliteCommand = Orden.Orden_Sqlite(Traducir(Sql))
+                Return Comando.ExecuteNonQuery()
             End Using
         End Function
 
         Private Shared Function Sentencia(ByVal Orden As OleDbCommand, ByVal Sql As String, ByVal ParamArray Valores As Object()) As Integer
-            Using Sqlite As SqliteCommand = Orden.Connection.Sqlite.CreateCommand()
-                Sqlite.CommandText = Sql
+            Using Comando As SqliteCommand = Orden.Connection.Sqlite.CreateCommand()
+                Comando.CommandText = Sql
                 For Each Valor As Object In Valores
-                    Sqlite.Parameters.Add(New SqliteParameter() With {.Value = Valor})
+                    Comando.Parameters.Add(New SqliteParameter() With {.Value = Valor})
                 Next
-                Return Sqlite.ExecuteNonQuery()
+                Return Comando.ExecuteNonQuery()
             End Using
         End Function
 
         ' Name, declared type and key flag of each column of a table, in order.
         Private Shared Function Columnas(ByVal Orden As OleDbCommand, ByVal Base As String, ByVal Tabla As String) As List(Of String())
             Dim Lista As New List(Of String())
-            Using Sqlite As SqliteCommand = Orden.Connection.Sqlite.CreateCommand()
-                Sqlite.CommandText = "PRAGMA " & Base & ".table_info([" & Tabla & "])"
-                Using Lector As SqliteDataReader = Sqlite.ExecuteReader()
+            Using Comando As SqliteCommand = Orden.Connection.Sqlite.CreateCommand()
+                Comando.CommandText = "PRAGMA " & Base & ".table_info([" & Tabla & "])"
+                Using Lector As SqliteDataReader = Comando.ExecuteReader()
                     While Lector.Read()
                         Lista.Add(New String() {CStr(Lector("name")), CStr(Lector("type")), CStr(Lector("pk"))})
                     End While

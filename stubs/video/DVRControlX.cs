@@ -62,8 +62,8 @@ namespace DVRControlXLib
             {
                 return 0;
             }
-            ulong jugado = (ulong)(DateTime.UtcNow - inicio.Value).TotalSeconds;
-            return (uint)Math.Min(desde + jugado, hasta);
+            ulong reproducido = (ulong)(DateTime.UtcNow - inicio.Value).TotalSeconds;
+            return (uint)Math.Min(desde + reproducido, hasta);
         }
 
         public void AboutBox() { throw new NotImplementedException(); }

@@ -20,8 +20,8 @@ namespace DrareRix
         int sesion;
         int canal;
         bool vivo;
-        DateTime inicio;
-        DateTime? desde;
+        DateTime desde;
+        DateTime? inicio;
         TimeSpan reproducido;
 
         public string IPAddr { get; set; }
@@ -74,9 +74,9 @@ namespace DrareRix
             }
             canal = channel;
             vivo = false;
-            inicio = DateTime.ParseExact(string.Join(" ", campos), "yyyy M d H m s", CultureInfo.InvariantCulture);
+            desde = DateTime.ParseExact(string.Join(" ", campos), "yyyy M d H m s", CultureInfo.InvariantCulture);
             reproducido = TimeSpan.Zero;
-            desde = DateTime.UtcNow;
+            inicio = DateTime.UtcNow;
             return 0;
         }
 
@@ -87,7 +87,7 @@ namespace DrareRix
             {
                 return DateTime.Now.ToString(FormatoFotograma, CultureInfo.InvariantCulture);
             }
-            if (desde == null && reproducido == TimeSpan.Zero)
+            if (inicio == null && reproducido == TimeSpan.Zero)
             {
                 return "";
             }
@@ -100,16 +100,16 @@ namespace DrareRix
 
         DateTime Posicion()
         {
-            TimeSpan tiempo = reproducido + (desde == null ? TimeSpan.Zero : DateTime.UtcNow - desde.Value);
-            return inicio.AddSeconds(Math.Floor(tiempo.TotalSeconds));
+            TimeSpan tiempo = reproducido + (inicio == null ? TimeSpan.Zero : DateTime.UtcNow - inicio.Value);
+            return desde.AddSeconds(Math.Floor(tiempo.TotalSeconds));
         }
 
         void Parar()
         {
-            if (desde != null)
+            if (inicio != null)
             {
-                reproducido += DateTime.UtcNow - desde.Value;
-                desde = null;
+                reproducido += DateTime.UtcNow - inicio.Value;
+                inicio = null;
             }
         }
 
