@@ -15,8 +15,6 @@ Public Class AllaDor
         ChDir("\JALNOTOR+NET")
 
 
-        MsgBox("Quitar esto")
-
         Iniciar_Campos()
 
         Timer1.Enabled = True
