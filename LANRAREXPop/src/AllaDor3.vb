@@ -128,6 +128,7 @@ Public Class AllaDor3
                     Timer1.Enabled = False
                     AxMedia1.Visible = False
                     Close()
+                    Exit Sub
                 End If
             End If
             If FechaHoraActual > Valor1 Then
@@ -245,6 +246,8 @@ Public Class AllaDor3
         End If
         Exit Sub
 ActionError:
+        Timer1.Enabled = False
+        lblVideo2.Text = Err.Description
     End Sub
     Private Sub Espera_Conexion_Camara(ByVal FechaPlay As String)
         Dim Contador As Double
