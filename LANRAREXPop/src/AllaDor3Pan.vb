@@ -164,6 +164,7 @@ Public Class AllaDor3Pan
                 Timer1.Enabled = False
                 AxMedia1.Visible = False
                 Close()
+                Exit Sub
             End If
         End If
 
