@@ -29,8 +29,8 @@ Public Class AllaDor3Vis
         FechaHoraInicio = ""
         FechaHoraFin = ""
         Sw_Inicio = True                        ' Uso para saber si hay que actualizar las etiquetas cuando espera el tiempo para pedir el siguiente Frame
-        Visualizar_Video(Fecha_Video_General)
         Timer1.Enabled = True
+        Visualizar_Video(Fecha_Video_General)
 
     End Sub
 
@@ -39,8 +39,8 @@ Public Class AllaDor3Vis
         Dim FechaVideo As Date
         Dim FechaString As String
 
-        ' A failing step is skipped and the next one runs, so the timer keeps ticking.
-        On Error Resume Next
+        ' A failure shows the error in the label instead of a time; the timer keeps ticking.
+        On Error GoTo Tick_Error
 
         ' Muestro el tiempo actual del Video porque ahora OnPosition no funciona
         FechaString = Format(Convertir_TimeStamp_Date((AxDVRControlX1.GetPlaybackTime) - TimeStamp_Desfase), "dd/MM/yyyy HH:mm:ss")
@@ -48,6 +48,10 @@ Public Class AllaDor3Vis
         lblVideo2.Text = Format(FechaVideo, "dd/MM/yyyy HH:mm:ss")
         Sw_Inicio = False
         AxDVRControlX1.Visible = True
+        Exit Sub
+
+Tick_Error:
+        lblVideo2.Text = Err.Description
 
     End Sub
 
@@ -76,7 +80,7 @@ Public Class AllaDor3Vis
         Dim Ind As Integer
         Dim TS As Double
 
-        ' Any error ends the sub without playback; Load still enables the timer afterwards.
+        ' Any error ends the sub without playback, shows the error in the label and stops the timer.
         On Error GoTo AXDECX1_Error
 
 
@@ -127,6 +131,8 @@ Public Class AllaDor3Vis
         Exit Sub
 
 AXDECX1_Error:
+        Timer1.Enabled = False
+        lblVideo2.Text = Err.Description
 
 
     End Sub
