@@ -703,6 +703,7 @@ Process1_Error:
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
+        FileClose(1)
         Barra1.Visible = False
     End Sub
     Private Sub Crear_Xml()
@@ -1030,7 +1031,8 @@ Process1_Error:
 Aceptar_Err:
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
-        Dbg.Close()
+        If Not con Is Nothing Then con.Close()
+        If Not Dbg Is Nothing Then Dbg.Close()
         Barra1.Visible = False
 
     End Sub
@@ -1147,6 +1149,7 @@ Process1_Error:
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
+        FileClose(1)
         Barra1.Visible = False
     End Sub
 
@@ -1238,6 +1241,7 @@ Process1_Error:
 
 Process1_Error:
         Habilitar_Botones()
+        FileClose(1)
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
         Barra1.Visible = False
