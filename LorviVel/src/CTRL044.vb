@@ -13,7 +13,7 @@ Imports System.Xml
 Friend Class Ctrl044
 	Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl044
     Private Shared m_InitializingDefInstance As Boolean
 
 	Private Db As New OleDb.OleDbConnection(CONEXIONMDB)
@@ -38,16 +38,16 @@ Friend Class Ctrl044
     Private Texto As New iTextSharp.text.Phrase
     Private cb As PdfContentByte
 
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl044
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl044()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl044)
             m_vb6FormDefInstance = Value
         End Set
     End Property
@@ -384,7 +384,7 @@ Friend Class Ctrl044
                     Document.NewPage()
                     Cabecera(writer, Document, Valor(Validar(FVisit.Tables(0).Rows(I).Item("xSite"))))
                     Contador_Lineas = 1
-                    Contador = 0
+                    Contador = 1
                 End If
                 Src = 0
                 Posicion_Linea += 15
@@ -473,6 +473,8 @@ Wto_Error:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
         Barra1.Visible = False
+        On Error GoTo -1
+        On Error Resume Next
         ' writer is set only after GetInstance succeeds. If it is Nothing, Document was either
         ' never opened or never created, so Close is skipped.
         If Not writer Is Nothing Then
@@ -487,6 +489,7 @@ Wto_Error:
         Dim Nombre_Fichero As String
         Dim Sitio As Double
         Dim Cadena As String
+        Dim Abierto As Boolean
         Dim Contador As Integer
 
         On Error GoTo Wto_Error
@@ -495,6 +498,7 @@ Wto_Error:
         ' File number 1 is fixed. If that number is already open elsewhere, FileOpen fails and the
         ' handler reports the error.
         FileOpen(1, Nombre_Fichero, OpenMode.Output)
+        Abierto = True
 
         Cadena = Mensaje(Me.Name, 9)
         ' A trailing colon is stripped from each heading so that it lines up with the unpunctuated
@@ -599,6 +603,7 @@ Wto_Error:
         Next I
 
         FileClose(1)
+        Abierto = False
 
         Db.Close()
 
@@ -618,6 +623,9 @@ Wto_Error:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
         Barra1.Visible = False
+        If Abierto Then
+            FileClose(1)
+        End If
 
     End Sub
 
