@@ -426,8 +426,8 @@ Partial Friend Class Ctrl001
         Kill(".\Traza_Log*.*")
 
 
-        ' From here any error sends control to err_acceso, which skips the failing statement and
-        ' continues.
+        ' From here any error sends control to err_acceso, which shows the error and ends the
+        ' program.
         On Error GoTo err_acceso
 
         ' The site record is created before login and again at 460, after the database and
@@ -590,7 +590,8 @@ Partial Friend Class Ctrl001
         Exit Sub
 
 err_acceso:
-        Resume Next
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Log-Ev1")
+        End
     End Sub
     ''' <summary>
     ''' The cancel flag is read and written back unchanged, so this handler never blocks closing.
