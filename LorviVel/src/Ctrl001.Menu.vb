@@ -16,7 +16,7 @@ Partial Friend Class Ctrl001
         Dim ROWS, RRR As Double
         Dim SOLICITUD As Short
 
-        ' Errors from here on are ignored and execution carries on, so the connection is still
+        ' Errors from here on do not stop execution, so the connection is still
         ' closed and the tree is made visible again.
         On Error Resume Next
         TVW.Visible = False
@@ -43,6 +43,11 @@ Partial Friend Class Ctrl001
         DATA.Clear()
         DADT.SelectCommand.CommandText = SQL_ADO
         DADT.Fill(DATA)
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "Error")
+            CONEXIONIDIOMAS.Close() : TVW.EndUpdate() : Flecha(Me) : TVW.Visible = True
+            Exit Sub
+        End If
         ' An empty result gives -1, so the loop does not run and only the root node remains.
         ROWS = DATA.Tables(0).Rows.Count - 1
         For RRR = 0 To ROWS
