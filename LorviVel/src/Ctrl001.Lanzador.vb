@@ -667,8 +667,7 @@ Partial Friend Class Ctrl001
         FileCopy(BASE_DATOS, Directorio_Trabajo & "DatsysNet.Bak")
         WTEXT = "05"
         ' From here until CompactDatabase succeeds, no live database exists at BASE_DATOS. If
-        ' compaction fails, only the timestamped copy and DatsysNet.Bak remain in
-        ' Directorio_Trabajo.
+        ' compaction fails, the handler below copies DatsysNet.Bak back to BASE_DATOS.
         Kill(BASE_DATOS)
         WTEXT = "07"
         ' The .Bak copy is the source and the original path is the target. Engine Type=5 makes Jet
@@ -682,6 +681,7 @@ Partial Friend Class Ctrl001
         Exit Sub
 Fallo:
         Call Flecha(Me)
+        If WTEXT = "07" Then FileCopy(Directorio_Trabajo & "DatsysNet.Bak", BASE_DATOS)
         ' Visual Basic error 55 is "file already open", usually because the database is still in
         ' use. It gets a plain message; any other error reports the step reached in WTEXT.
         If Err.Number = 55 Then
