@@ -163,6 +163,7 @@ Partial Friend Class Ctrl001
         Exit Sub
 
 Salir:
+        MiConexion.Close()
 
         ' Only error 5 is reported, and End then terminates the whole application. Any other error
         ' returns silently without saving.
@@ -456,7 +457,7 @@ Salir:
                 MiDataAdapter.Fill(MiDataSet)
                 MiConexion.Close()
 
-                If MiDataSet.Tables(0).Rows.Count = 0 Then Exit Sub
+                If MiDataSet.Tables(0).Rows.Count = 0 Then GoTo ERROR_IP
 
                 ' Only the first site, ordered by xSite, is used for the connection.
                 Datos = MiDataSet.Tables(0).Rows(0)
@@ -534,7 +535,7 @@ FIN_EXEC:
                 MiDataAdapter.Fill(MiDataSet)
                 MiConexion.Close()
 
-                If MiDataSet.Tables(0).Rows.Count = 0 Then Exit Sub
+                If MiDataSet.Tables(0).Rows.Count = 0 Then GoTo Error_USBHID
 
                 Datos = MiDataSet.Tables(0).Rows(0)
                 id_hex = Trim(Validar(Datos("XIden")))
