@@ -97,6 +97,7 @@ error01:
         Me.CentralLibreAcceso.Items.Clear()
 
         oConexion.Open()
+        Try
 
         sSQL = "Select * from FSites order by xSite"
 
@@ -124,7 +125,9 @@ error01:
 
         Next
 
-        oConexion.Close()
+        Finally
+            oConexion.Close()
+        End Try
 
         ' Throws when FSites is empty. The error reaches the handler in Configurar_Columnas, so
         ' the grid is not made visible.
@@ -141,17 +144,17 @@ error01:
 
         Dim Bloque As String
         Dim Estado_Reles As String
-        ' Both arrays are indexed by grid row (0 to 20) and by plan number 1 to 4.
-        Dim Estado_Estados(20, 5) As String
-        Dim Estados(20, 5) As String
-        Dim Grupo_Libre_Acceso(20) As String
+        ' Both arrays are indexed by grid row and by plan number 1 to 4.
+        Dim Estado_Estados(Me.DataGrid1.RowCount, 5) As String
+        Dim Estados(Me.DataGrid1.RowCount, 5) As String
+        Dim Grupo_Libre_Acceso(Me.DataGrid1.RowCount) As String
 
         Dim i, ii, iii, f, c, r, uc, ur As Integer
 
         '******************************
         '*** Borro todas las marcas ***
         '******************************
-        For i = 1 To 20
+        For i = 1 To Me.DataGrid1.RowCount
 
             For ii = 1 To 5
                 Estado_Estados(i, ii) = ""
@@ -222,7 +225,7 @@ error01:
                 ' as the live ones above.
                 Call Leer_Bloque(Valor(Me.DataGrid1.Item(0, i).Value), 5, Bloque)
 
-                Estado_Reles = Pasar_Ascii_a_8_Bits(Asc(Mid(Bloque, 39, 1)))
+                If Len(Bloque) >= 39 Then Estado_Reles = Pasar_Ascii_a_8_Bits(Asc(Mid(Bloque, 39, 1)))
 
                 If Mid(Estado_Reles, 5, 1) = "1" Then Estado_Estados(i, 4) = "1"
                 If Mid(Estado_Reles, 6, 1) = "1" Then Estado_Estados(i, 3) = "1"
@@ -423,7 +426,7 @@ error01:
 
                         ' No reply marks the whole connection as lost and rebuilds the grid, then
                         ' jumps to sin_conexion. Bloque is still empty there, so the row is
-                        ' labelled disconnected and the loop moves to the next site.
+                        ' labelled disconnected and the pass ends.
                         Me.btnConectar.Text = Mensaje("Ctrl032", 201) & "..."
                         Me.IconoConexion.Enabled = False
                         Me.sts1.Panels(3).Text = Mensaje("Ctrl001", 34)
@@ -444,7 +447,7 @@ error01:
                 Call Leer_Bloque(Valor(Me.DataGrid1.Item(0, c).Value), dfecha, Bloque)
 
                 ' An empty or "ERROR" read also drops the connection and reloads the grid. It then
-                ' goes straight to the next site, so this row gets no disconnected label.
+                ' ends the pass, so this row gets no disconnected label.
                 If Trim(Bloque) = "ERROR" Or Trim(Bloque) = "" Then
                     MsgBox(Mensaje("Ctrl032", 58))
                     Me.btnConectar.Text = Mensaje("Ctrl032", 201) & "..."
@@ -459,7 +462,7 @@ error01:
                     sts1.Panels(6).Text = ""
                     Me.lblExpbloques.Text = ""
 
-                    GoTo cambio_de_central
+                    Exit Sub
 
                 End If
 
@@ -500,7 +503,7 @@ sin_conexion:
                     Me.DataGrid1.Item(2, c).Style.ForeColor = Me.lblDesconectado.ForeColor
                 End If
 
-                If Trim(Bloque) = "" Then GoTo cambio_de_central
+                If Trim(Bloque) = "" Then Exit Sub
 
                 ' Byte 43 of block 6 maps to the mode out of order: code 0 gives 1 (normal), 2
                 ' gives 2 (prohibited) and 1 gives 3 (universal). Any other code leaves 0, so the
@@ -537,7 +540,9 @@ cambio_de_central:
             ' Users at level 2 never get the menu.
             If Valor(Nivel_Usuario) = 2 Then Exit Sub
 
-            ' The row used is the current cell's row, which a right click alone does not move.
+            ' The current cell is first moved to the clicked row, and that row is used.
+            Dim hti As DataGridView.HitTestInfo = Me.DataGrid1.HitTest(e.X, e.Y)
+            If hti.RowIndex >= 0 And hti.ColumnIndex >= 0 Then Me.DataGrid1.CurrentCell = Me.DataGrid1.Item(hti.ColumnIndex, hti.RowIndex)
             If Valor(Validar(Me.DataGrid1.Item(0, Me.DataGrid1.CurrentCellAddress.Y).Value)) <> 0 Then
 
                 ' A mode of 0 means it was not read or not recognised, so no menu is shown.
