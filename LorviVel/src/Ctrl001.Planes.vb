@@ -67,6 +67,7 @@ Partial Friend Class Ctrl001
 
         Exit Sub
 ErrorHandler:
+        conexion.Close()
         ' Includes the SQL text so the message shows which statement failed.
         Visualizar_Error("Main - Bor. Mvtos. : " + DCadena)
     End Sub
@@ -478,6 +479,7 @@ ErrorHandler:
         Dim gruposacceso As Double
 
         Conexion.Open()
+        Try
         DCadena = "Select * from FPlan Where xSite = " & Valor(CentralPlan.Text)
         Adaptador = New OleDbDataAdapter(DCadena, Conexion)
         Datos_FPlan.Clear()
@@ -521,7 +523,9 @@ ErrorHandler:
         If gruposacceso = 0 Then
             Sw_Sin_Grupo_Libre_Acceso = True
         End If
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
     End Sub
 
     ''' <summary>
