@@ -104,6 +104,7 @@ Friend Class Ctrl004
 
 ErrorHandler:
 
+        Db.Close()
         Visualizar_Error(Me.Name & " - Dat.")
 
     End Sub
@@ -244,6 +245,7 @@ parada:
 
 ErrorHandler:
 
+        Db.Close()
         Visualizar_Error(Me.Name & " - Grab. ")
 
     End Sub
