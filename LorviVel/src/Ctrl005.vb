@@ -94,7 +94,7 @@ Friend Class Ctrl005
             End If
             ' Character 40 of block 6 holds the unknown-users flag as the raw value 1 or 0, not
             ' the digit, so Asc is compared with 1.
-            If Asc(Mid(Cadena, 40, 1)) = 1 Then
+            If Len(Cadena) >= 40 AndAlso Asc(Mid(Cadena, 40, 1)) = 1 Then
                 chkDesconocidos.Checked = True
             End If
         End If
@@ -103,7 +103,8 @@ Friend Class Ctrl005
 	
 	
 	''' <summary>
-	''' Fills the form from FConfig. Any error jumps to Err_Cargar, which only shows the error.
+	''' Fills the form from FConfig. Any error jumps to Err_Cargar, which closes the connection,
+	''' restores the cursor and shows the error.
 	''' </summary>
 	Private Sub Cargar_Datos()
         Dim Cadena As String
@@ -194,6 +195,8 @@ Friend Class Ctrl005
         Exit Sub
 
 Err_Cargar:
+        Db_Aux.Close()
+        Flecha(Me)
         Visualizar_Error(Me.Name & " - Dat.")
 	End Sub
 	
@@ -378,10 +381,9 @@ Err_Cargar:
                 Cadena = ""
                 Dir = 6
                 Leer_Bloque(Valor(Validar(DS_Aux.Tables(0).Rows(K).Item("xSite"))), Dir, Cadena)
-                ' An empty reply stops the whole save: later sites are not written, and
-                ' Cargar_Parametros and Flecha are not called.
-                If Trim(Cadena) = "" Then
-                    Exit Sub
+                ' An empty or failed reply skips only this site; later sites are still written.
+                If Trim(Cadena) = "" Or Trim(Cadena) = "ERROR" Then
+                    Continue For
                 End If
                 If chkDesconocidos.Checked = True Then
                     ' Only character 40 is replaced; 1..39 and 41..end are kept. Chr("1") gives
@@ -397,8 +399,7 @@ Err_Cargar:
             Db_Aux.Close()
         End If
 
-        ' Reloads the global parameters from the saved rows. Reached only when no error occurred
-        ' and no site read came back empty.
+        ' Reloads the global parameters from the saved rows. Reached only when no error occurred.
         Cargar_Parametros()
 
         Flecha(Me)
@@ -406,6 +407,8 @@ Err_Cargar:
         Exit Sub
 
 Err_Grabar:
+        Db_Aux.Close()
+        Flecha(Me)
         Visualizar_Error(Me.Name & " - Grab. ")
 	End Sub
 	
