@@ -188,6 +188,7 @@ Partial Friend Class Ctrl006
         SwCambio = False
         Exit Sub
 Err_Cargar_datos:
+        Db.Close()
         Visualizar_Error(Me.Name & " - Dat.")
     End Sub
     ''' <summary>
@@ -226,12 +227,14 @@ Err_Cargar_datos:
                         MsgBox(Mensaje(Me.Name, 6))
                         TB.Focus()
                         Flecha(Me)
+                        Habilitar_Controles()
                         Exit Sub
                     End If
                     If MinI < 0 Or MinI > 59 Then
                         MsgBox(Mensaje(Me.Name, 7))
                         TB.Focus()
                         Flecha(Me)
+                        Habilitar_Controles()
                         Exit Sub
                     End If
                     For Each TBt As System.Windows.Forms.Control In Controls
@@ -243,18 +246,21 @@ Err_Cargar_datos:
                                     MsgBox(Mensaje(Me.Name, 6))
                                     TBt.Focus()
                                     Flecha(Me)
+                                    Habilitar_Controles()
                                     Exit Sub
                                 End If
                                 If MinF < 0 Or MinF > 59 Then
                                     MsgBox(Mensaje(Me.Name, 7))
                                     TBt.Focus()
                                     Flecha(Me)
+                                    Habilitar_Controles()
                                     Exit Sub
                                 End If
                                 If HoraI = HoraF And MinI > MinF Then
                                     MsgBox(Mensaje(Me.Name, 3), MsgBoxStyle.Information, Me.Name)
                                     TBt.Focus()
                                     Flecha(Me)
+                                    Habilitar_Controles()
                                     Exit Sub
                                 End If
                             End If
@@ -341,13 +347,15 @@ Err_Cargar_datos:
         Exit Sub
 Err_Grabar_Datos:
         Habilitar_Controles()
+        Db.Close()
         Visualizar_Error(Me.Name & " - Grab. ")
     End Sub
     Private Sub Salir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Salir.Click
         Me.Close()
     End Sub
     Private Sub lblIndicador_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblIndicador.DoubleClick
-        If lblIndicador.Text = "1" Then lblIndicador.Text = "2" Else If lblIndicador.Text = "2" Then lblIndicador.Text = "3" Else lblIndicador.Text = "1"
+        If SwCambio Then Grabar_Datos()
+        If Valor(lblIndicador.Text) = 1 Then lblIndicador.Text = "2 / 3" Else If Valor(lblIndicador.Text) = 2 Then lblIndicador.Text = "3 / 3" Else lblIndicador.Text = "1 / 3"
         Cargar_Datos()
     End Sub
     ''' <summary>
