@@ -133,6 +133,8 @@ Partial Friend Class Ctrl008
         SwCambio = False
         Exit Sub
 L0:
+        DBGrab.Close()
+        Flecha(Me)
         Visualizar_Error(Me.Name & " - Grab. ")
     End Sub
     ''' <summary>
@@ -198,11 +200,16 @@ L0:
         xProtection = "000"
 
         Db.Open()
-        Criterio = "Select * from FDoor where xSite = " & Valor(ComboBox1.Text) & " and xDoor = " & Valor(ComboBox2.Text)
-        Da = New OleDbDataAdapter(Criterio, Db)
-        FDoor.Clear()
-        Da.SelectCommand.CommandText = Criterio
-        Da.Fill(FDoor)
+        Try
+            Criterio = "Select * from FDoor where xSite = " & Valor(ComboBox1.Text) & " and xDoor = " & Valor(ComboBox2.Text)
+            Da = New OleDbDataAdapter(Criterio, Db)
+            FDoor.Clear()
+            Da.SelectCommand.CommandText = Criterio
+            Da.Fill(FDoor)
+        Catch
+            Db.Close()
+            Throw
+        End Try
 
 
         If FDoor.Tables(0).Rows.Count Then
