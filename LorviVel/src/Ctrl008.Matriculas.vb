@@ -380,6 +380,8 @@ L0:     Timer3.Enabled = False
         backBrush.Dispose()
 
         foreBrush.Dispose()
+
+        stringFormat.Dispose()
     End Sub
 
 
@@ -471,6 +473,7 @@ L0:     Timer3.Enabled = False
         On Error Resume Next
         frm.ShowDialog(Me)
         xULTIMA_MATRICULA = ""
+        frm.Dispose()
 
     End Sub
 
