@@ -527,6 +527,7 @@ Salida:
         Exit Sub
 Salida:
 
+        FileClose(1)
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Name)
         Db.Close()
