@@ -19,13 +19,13 @@ Friend Class Ctrl011
 	End Sub
 
 #Region "Upgrade Support "
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl011
 	Private Shared m_InitializingDefInstance As Boolean
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl011
 		Get
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
 				m_InitializingDefInstance = True
-				m_vb6FormDefInstance = New Ctrl002()
+				m_vb6FormDefInstance = New Ctrl011()
 				m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance
@@ -127,11 +127,13 @@ Friend Class Ctrl011
 			End If
 		End If
 
+		Db.Close()
 		Habilitar_Botones()
 		Close()
 		Exit Sub
 
 Errores:
+		Db.Close()
 		Habilitar_Botones()
 		Timer1.Enabled = False
 		MsgBox(Mensaje(Me.Name, 5), MsgBoxStyle.Information, Text)
