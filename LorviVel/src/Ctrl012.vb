@@ -45,6 +45,7 @@ Friend Class Ctrl012
     End Sub
     Private Sub Grabar_Modificaciones()
         ' Only input nodes that are not greyed by the plan can take a tag.
+        If Tvw.SelectedNode Is Nothing OrElse Tvw.SelectedNode.Name = "" Then Exit Sub
         If Mid$(Tvw.SelectedNode.Name, 1, 1) = "S" Then
             Exit Sub
         ElseIf Mid$(Tvw.SelectedNode.Name, 1, 1) = "P" Then
@@ -164,6 +165,8 @@ Friend Class Ctrl012
         SwCambio = False
         Exit Sub
 Error1:
+        Db.Close()
+        Flecha(Me)
         Habilitar_Controles()
         Visualizar_Error(Me.Name & " - Grab. ")
     End Sub
@@ -189,6 +192,7 @@ Error1:
         Tvw.SelectedNode.ImageIndex = 0
 
         Err.Clear()
+        On Error GoTo Error1
         lblSitio.Text = ""
         lblPuerta.Text = ""
         lblEntrada.Text = ""
@@ -326,6 +330,12 @@ Error1:
         ' and can set SwCambio. Clearing it last keeps a fresh load from counting as an unsaved
         ' change.
         SwCambio = False
+        Exit Sub
+Error1:
+        Db.Close()
+        Flecha(Me)
+        Tvw.Visible = True
+        Visualizar_Error(Me.Name & " - Ini. ")
     End Sub
 
     Private Sub Cargar_Tag()
@@ -432,7 +442,7 @@ Error1:
             lblPuerta.Text = ""
             lblEntrada.Text = ""
             ComboBox1.Enabled = False
-        Else
+        ElseIf Mid$(TvwT.Name, 1, 1) = "I" Then
             If Mid$(TvwT.Name, 1, 1) = "I" Then
                 Sitio = Valor(Mid$(TvwT.Name, 2, 2))
                 Puerta = Valor(Mid$(TvwT.Name, 4, 2))
@@ -454,6 +464,7 @@ Error1:
             If Can = 0 Then
 
                 Db.Open()
+                Try
                 Criterio = "Select * from FInput where xSite = " & Sitio & " and xDoor = " & Puerta & " and xInput = " & Entrada
                 Da = New OleDbDataAdapter(Criterio, Db)
                 FTabla.Clear()
@@ -464,7 +475,9 @@ Error1:
 
                     Can = Valor(Validar(FTabla.Tables(0).Rows(0)("xTag")))
                 End If
-                Db.Close()
+                Finally
+                    Db.Close()
+                End Try
             End If
             ' Each change of SelectedIndex here fires Grabar_Modificaciones for this node. That
             ' sets SwCambio and rewrites the node text from whatever item is selected at that
@@ -490,8 +503,11 @@ Error1:
         ' Removes every FInput row for all sites, then sends the same "RELENT" notice as a save.
         Criterio = "Delete * from FInput"
         Dim Del As New OleDbCommand(Criterio, Db)
-        Dim RecordsAffected As Double = Del.ExecuteNonQuery
-        Db.Close()
+        Try
+            Dim RecordsAffected As Double = Del.ExecuteNonQuery
+        Finally
+            Db.Close()
+        End Try
         If SW_CONECTADO Then
             Grabar_Multicentral("RELENT", 0)
         Else
