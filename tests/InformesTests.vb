@@ -43,9 +43,10 @@ Public Class InformesTests
     Public Shared Sub Entradas()
         Dim Base As String = Preparar_Base() & "/DatsysNet.mdb"
         Ejecutar(Base, "insert into FDoor (xSite, xDoor, xDescription, xType) values (1, 1, 'Puerta Uno', '001'), (1, 2, 'Puerta Dos', '001'), (1, 3, 'Puerta Tres', '001')")
-        Ejecutar(Base, "insert into FInput (xSite, xDoor, xInput, xTag) values (1, 1, 1, 11), (1, 2, 3, 12), (1, 3, 1, 13)")
-        Ejecutar(Base, "insert into FTag (xTag, xName) values (11, 'Titular Once'), (12, 'Titular Doce'), (13, 'Titular Trece')")
-        Exportar(New LorviVel.Ctrl015, Desde_Hasta("2", "2"), {"Puerta Dos", "Titular Doce"}, {"Puerta Uno", "Titular Once", "Puerta Tres", "Titular Trece"})
+        Ejecutar(Base, "insert into FInput (xSite, xDoor, xInput, xTag) values (1, 1, 1, 11), (1, 2, 3, 12), (1, 3, 1, 13), (2, 2, 1, 14)")
+        Ejecutar(Base, "insert into FTag (xTag, xName) values (11, 'Titular Once'), (12, 'Titular Doce'), (13, 'Titular Trece'), (14, 'Titular Catorce')")
+        ' Site 2's input on a door of the same number stays out of site 1's door.
+        Exportar(New LorviVel.Ctrl015, Desde_Hasta("2", "2"), {"Puerta Dos", "Titular Doce"}, {"Puerta Uno", "Titular Once", "Puerta Tres", "Titular Trece", "Titular Catorce"})
     End Sub
 
     <Fact>

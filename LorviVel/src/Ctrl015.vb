@@ -416,7 +416,7 @@ Friend Class Ctrl015
                 Tope_Entradas = 8
             End If
             For Entradas = 1 To Tope_Entradas
-                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xInput = " & Entradas
+                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xSite = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xSite"))) & " and xInput = " & Entradas
                 DaE = New OleDb.OleDbDataAdapter(Criterio, Db)
                 FEntradas.Clear()
                 DaE.SelectCommand.CommandText = Criterio
@@ -520,6 +520,7 @@ Error_Proceso1:
     ''' </summary>
     Private Sub Crear_Txt()
         Dim N02 As Integer
+        Dim Primera As Boolean = True
         Dim Desc_Tag As String
 
         'tratamiento de errores
@@ -599,19 +600,20 @@ Error_Proceso1:
                 Tope_Entradas = 8
             End If
             For N02 = 1 To Tope_Entradas
-                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xInput = " & N02
+                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xSite = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xSite"))) & " and xInput = " & N02
                 DaE = New OleDb.OleDbDataAdapter(Criterio, Db)
                 FEntradas.Clear()
                 DaE.SelectCommand.CommandText = Criterio
                 DaE.Fill(FEntradas)
                 If FEntradas.Tables(0).Rows.Count <> 0 Then
-                    ' Input 1 continues the door's own line. Higher input numbers are indented by
+                    ' The first existing input continues the door's own line. Later inputs are indented by
                     ' 10 + 5 + 40 = 55 spaces so they line up under the input column.
-                    If N02 > 1 Then
+                    If Not Primera Then
                         Print(1, Mid(Space(10), 1, 10))
                         Print(1, Mid(Space(5), 1, 5))
                         Print(1, Mid(Space(40), 1, 40))
                     End If
+                    Primera = False
                     Cadena = N02
                     Print(1, Mid(Cadena & Space(7), 1, 7))
 
@@ -632,6 +634,7 @@ Error_Proceso1:
             Next
             ' Ends each door's block with a separator line, including doors with no inputs.
             PrintLine(1, " ")
+            Primera = True
         Next
         'cerramos fichero
         FileClose(1)
@@ -742,15 +745,15 @@ Error_Proceso1:
             Nodo.InnerText = ""  'xInput
             Nodo01 = Hijo.AppendChild(Nodo)
             For N02 = 1 To Tope_Entradas
-                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xInput = " & N02
+                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xSite = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xSite"))) & " and xInput = " & N02
                 DaE = New OleDb.OleDbDataAdapter(Criterio, Db)
                 FEntradas.Clear()
                 DaE.SelectCommand.CommandText = Criterio
                 DaE.Fill(FEntradas)
-                ' Unlike the PDF, text and Excel outputs, the XML stops at the first missing input
-                ' number. Inputs numbered after a gap are left out.
+                ' Like the PDF, text and Excel outputs, the XML skips missing input numbers.
+                ' Inputs numbered after a gap are still included.
                 If FEntradas.Tables(0).Rows.Count = 0 Then
-                    Exit For
+                    Continue For
                 End If
                 Nodo = docXML.CreateElement("xNb")
                 Nodo.InnerText = N02
@@ -894,7 +897,7 @@ Error_Proceso1:
                 Tope_Entradas = 8
             End If
             For Entradas = 1 To Tope_Entradas
-                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xInput = " & Entradas
+                Criterio = "Select * from FInput where xDoor = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xDoor"))) & " and xSite = " & Valor(Validar(FSites.Tables(0).Rows(I).Item("xSite"))) & " and xInput = " & Entradas
                 DaE = New OleDb.OleDbDataAdapter(Criterio, Db)
                 FEntradas.Clear()
                 DaE.SelectCommand.CommandText = Criterio
