@@ -78,6 +78,7 @@ P_02:
             Criterio = Criterio & "         or (xDate = #" & Format(FechaAntx(FilaX), "MM-dd-yyyy HH:mm:ss") & "# and xLine > " & LineaAntx(FilaX) & "))) "
 P_03:
         Next FilaX
+        If NFila = 0 Then Criterio = Criterio & " 1 = 1 "
         Criterio = Criterio & " ) "
 
 P_04:
@@ -140,7 +141,7 @@ P_04:
         ' Large results size the grid once with 5 spare rows. Smaller ones grow 5 rows at a time
         ' in the loop.
         If FMvtos.Tables(0).Rows.Count > 50 Then
-            DataGrid1.RowCount = FMvtos.Tables(0).Rows.Count + 5
+            DataGrid1.RowCount = Ultima_Fila + FMvtos.Tables(0).Rows.Count + 5
         End If
 
         For FilaX = 0 To FMvtos.Tables(0).Rows.Count - 1
@@ -226,7 +227,7 @@ P_05:
             B = ""
             Criterio = "Select xDescription, xIO, xCameraNB, xWriter" & _
                        " from FDoor where xSite = " & Valor(Validar(Fila("xSite"))) & _
-                       " and xDoor = " & Fila("xDoor")
+                       " and xDoor = " & Valor(Validar(Fila("xDoor")))
 
             Da = New OleDbDataAdapter(Criterio, Db)
             FDoor.Clear()
@@ -455,6 +456,7 @@ LPrincipal:
         ' Errors during a timer refresh are not reported. A full load shows the error text and
         ' Proceso, which names the last step reached, with the error number and FilaX in the
         ' title.
+        Db.Close()
         If Sw_Añadir = True Then Exit Sub
 
         MsgBox("Mvtos Grid:" & Err.Description & " Process: " & Proceso, MsgBoxStyle.Information, Err.Number & " " & FilaX)
