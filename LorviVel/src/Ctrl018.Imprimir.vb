@@ -54,8 +54,8 @@ Partial Class Ctrl018
                 ' Cell 0 must follow the dd/MM/yy HH:mm:ss layout, read by fixed character
                 ' positions and rebuilt as year:month:day:hour:minute:second. For example,
                 ' "05/03/24 14:07:09" becomes "2024:03:05:14:07:09".
+                If Len(varebox) < 17 Then Exit Sub
                 varebox = "20" & Mid(varebox, 7, 2) & ":" & Mid(varebox, 4, 2) & ":" & Mid(varebox, 1, 2) & ":" & Mid(varebox, 10, 2) & ":" & Mid(varebox, 13, 2) & ":" & Mid(varebox, 16, 2)
-                If varebox = "" Then Exit Sub
                 Grabador_General = Validar(DataGrid1.Item(11, DataGrid1.CurrentCellAddress.Y).Value)
                 Camara_General = Validar(DataGrid1.Item(12, DataGrid1.CurrentCellAddress.Y).Value)
                 ' A zero recorder or camera means the event has no linked recording, so this exits
@@ -67,6 +67,7 @@ Partial Class Ctrl018
                 Instruccion_General = "CAMARA PLAY"
                 Segundos_Preambulo_General = 0
                 Segundos_PostAmbulo_General = 0
+                On Error GoTo ErrorVideo
                 Db.Open()
                 Criterio = "Select xSgPre, xSgPost from FDoor where xSite = " & Valor(Validar(DataGrid1.Item(4, DataGrid1.CurrentCellAddress.Y).Value)) & " and xDoor = " & Valor(Validar(DataGrid1.Item(5, DataGrid1.CurrentCellAddress.Y).Value))
                 Da = New OleDbDataAdapter(Criterio, Db)
@@ -109,6 +110,9 @@ Partial Class Ctrl018
                 End If
             End If
         End If
+        Exit Sub
+ErrorVideo:
+        Db.Close()
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
@@ -201,6 +205,8 @@ Partial Class Ctrl018
         Call Cargar_PopUp()
         Exit Sub
 ErrorTrap:
+        cnn2.Close()
+        Call Flecha(Me)
         Call Visualizar_Error(Name & " - Grab. ")
     End Sub
 
@@ -240,7 +246,7 @@ ErrorTrap:
     Private Sub Imprimir_Datos()
         ' These checks are independent, so a choice that matches more than one pattern runs more
         ' than one export.
-        If UCase(ComboImpre.Text) Like "*PDF*" Or ComboImpre.Text = Mensaje("Ctrl063", 101) Then Crear_Pdf()
+        If UCase(ComboImpre.Text) Like "*PDF*" Or ComboImpre.Text = Mensaje(Name, 101) Then Crear_Pdf()
         If UCase(ComboImpre.Text) Like "*XLS*" Then Crear_Xls()
         If UCase(ComboImpre.Text) Like "*TXT*" Then Crear_Txt()
     End Sub
