@@ -224,25 +224,25 @@ Error1:
             M1 = DataGrid1.Item(0, I).Value
             Print(1, Mid(M1 & Space(20), 1, 20))
 
-            M1 = DataGrid1.Item(1, I).Value
+            M1 = Validar(DataGrid1.Item(1, I).Value)
             Print(1, Mid(M1 & Space(10), 1, 10))
 
-            M1 = DataGrid1.Item(2, I).Value
+            M1 = Validar(DataGrid1.Item(2, I).Value)
             Print(1, Mid(M1 & Space(40), 1, 40))
 
-            M1 = DataGrid1.Item(3, I).Value
+            M1 = Validar(DataGrid1.Item(3, I).Value)
             Print(1, Mid(M1 & Space(10), 1, 10))
 
-            M1 = DataGrid1.Item(4, I).Value
+            M1 = Validar(DataGrid1.Item(4, I).Value)
             Print(1, Mid(M1 & Space(10), 1, 10))
 
-            M1 = DataGrid1.Item(5, I).Value
+            M1 = Validar(DataGrid1.Item(5, I).Value)
             Print(1, Mid(M1 & Space(5), 1, 5))
 
-            M1 = DataGrid1.Item(6, I).Value
+            M1 = Validar(DataGrid1.Item(6, I).Value)
             Print(1, Mid(M1 & Space(35), 1, 35))
 
-            M1 = DataGrid1.Item(10, I).Value
+            M1 = Validar(DataGrid1.Item(10, I).Value)
             PrintLine(1, Mid(M1 & Space(10), 1, 10))
 
 
@@ -266,6 +266,7 @@ Error1:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
         Barra1.Visible = False
+        FileClose(1)
 
     End Sub
 
@@ -428,6 +429,7 @@ Error1:
         Barra1.Visible = False
         Db.Close()
         If Not mObjExc Is Nothing Then
+            mObjExc.DisplayAlerts = False
             mObjExc.Quit()
             mObjExc = Nothing
         End If
@@ -465,6 +467,7 @@ Error1:
             ' Errors from the dialog are ignored so that the variable is always emptied below.
             On Error Resume Next
             .ShowDialog(Me)
+            .Dispose()
 
         End With
         ' Emptying it stops a later opening of Ctrl009 from seeing this record's code.
@@ -479,6 +482,9 @@ Error1:
             ' y comprobamos si es el campo matrícula y quitamos el campo al menu
 
 
+            If Me.DataGrid1.CurrentCellAddress.Y < 0 Then
+                Exit Sub
+            End If
             If Valor(Validar(Me.DataGrid1.Item(1, Me.DataGrid1.CurrentCellAddress.Y).Value)) <> 0 Then
                 Exit Sub
             End If

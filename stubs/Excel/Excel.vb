@@ -16,6 +16,8 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
     Public Class Application
         Public Property Visible As Boolean
+        ' With nothing on screen there is no prompt to silence.
+        Public Property DisplayAlerts As Boolean
         Public ReadOnly Property Workbooks As New Workbooks
 
         ' Nothing runs outside this process, so there is nothing to end.
