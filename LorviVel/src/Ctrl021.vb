@@ -126,6 +126,7 @@ Friend Class Ctrl021
         SwProceso = "02"
 
         Sw_Primera_Central = True
+        SwError = False
         ' Only rows with a non-blank column 1 are imported, and column 0 gives the site number
         ' passed as Sitio.
         For I = 0 To Ctrl001.DataGrid1.RowCount - 1
@@ -133,8 +134,8 @@ Friend Class Ctrl021
                 Grabar_Datos_Central(Automatico, Valor(Validar(Ctrl001.DataGrid1.Item(0, I).Value)))
             End If
         Next
-        ' Grabar_Datos_Central resets SwError to False when it starts and handles its own errors
-        ' at L4. This test therefore reflects only the last controller processed. A failure inside
+        ' SwError is cleared before the loop and set by Grabar_Datos_Central, which handles its own
+        ' errors at L4. This test therefore reflects every controller processed. A failure inside
         ' that call never reaches L0.
         If SwError = False Then
             If Automatico = False Then
@@ -272,8 +273,6 @@ L1:
         Dim WW4 As Double
 
         Dim Vht(3) As Integer
-
-        SwError = False
 
         ' In automatic mode the dialog is hidden, and progress text goes to the tray icon.
         If Automatico = True Then
@@ -2259,18 +2258,18 @@ Salida:
         Gosub_Pasado = "UPD-96"
         Db_Central.Close()
         Gosub_Pasado = "UPD-97"
-        Me.Close()
         Gosub_Pasado = "UPD-98"
         Exit Sub
 
 ' Reached either by an exception or by a block read returning "ERROR". A block read raises no
 ' exception, so Err.Description may be empty and the logged text depends on Gosub_Pasado. In
-' manual mode nothing is shown here; Importar_Datos only sees SwError and skips its success
-' message.
+' manual mode the same text is shown in a dialog, and Importar_Datos sees SwError and skips its
+' success message.
 L4:
         SwError = True
         Db_Central.Close()
         If Automatico = False Then
+            MsgBox(Err.Description & " Process: " & Gosub_Pasado, MsgBoxStyle.Information, Text)
             Exit Sub
         Else
             Grabar_Historico(Err.Description & ":" & Gosub_Pasado, "")
