@@ -1,6 +1,6 @@
 Friend Class Ctrl022
 	Inherits System.Windows.Forms.Form
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl022
 	Private Shared m_InitializingDefInstance As Boolean
 	Dim Db As New OleDb.OleDbConnection(CONEXIONMDB)
 	Dim Da As New OleDb.OleDbDataAdapter
@@ -9,16 +9,16 @@ Friend Class Ctrl022
 	Dim Criterio As String
 	Dim I As Integer
 
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl022
 		Get
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
 				m_InitializingDefInstance = True
-				m_vb6FormDefInstance = New Ctrl002()
+				m_vb6FormDefInstance = New Ctrl022()
 				m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance
 		End Get
-		Set(ByVal Value As Ctrl002)
+		Set(ByVal Value As Ctrl022)
 			m_vb6FormDefInstance = Value
 		End Set
 	End Property
@@ -130,6 +130,7 @@ Friend Class Ctrl022
 		Exit Sub
 
 Err_ctrl022:
+		Db.Close()
 		Reloj(Me)
 		Flecha(Me)
 		Habilitar_Controles()
