@@ -108,8 +108,9 @@ Friend Class Ctrl023
 
         If Trim(TextBox1.Text) <> "" Then
             ' Exporting onto the working database itself is refused and goes straight to the
-            ' failure message.
-            If UCase(TextBox1.Text) = UCase(BASE_DATOS) Then
+            ' failure message. The dialog gives a full path and BASE_DATOS is relative, so both are
+            ' compared as full paths.
+            If UCase(System.IO.Path.GetFullPath(Replace(TextBox1.Text, "\", "/"))) = UCase(System.IO.Path.GetFullPath(Replace(BASE_DATOS, "\", "/"))) Then
                 GoTo Error_Archivo
             End If
             ' Kill raises an error when a file does not exist; Resume Next lets a first export
@@ -311,18 +312,26 @@ Error_Conexion:
         ' control falls into Error_Archivo.
         g = g + 1
         If g < 20 Then
-            Db1.Close()
-            Esperar(1)
-            Db1.Open()
+            Reabrir_Conexion(Db1)
             Resume
         End If
 Error_Archivo:
+        Db1.Close()
         Habilitar_Botones()
         Flecha(Me)
         ' When reached from the same-file check, no error was raised, so Err.Number in the caption
         ' is 0.
         MyResult = MsgBox(Mensaje(Me.Name, 25), vbOKOnly + vbInformation, Err.Number & "-" & Me.Text)
 
+    End Sub
+
+    Private Sub Reabrir_Conexion(ByVal Conexion As OleDbConnection)
+        Try
+            Conexion.Close()
+            Esperar(1)
+            Conexion.Open()
+        Catch
+        End Try
     End Sub
 
 End Class
