@@ -158,22 +158,25 @@ Public Class MenuTests
         Assert.Equal({"12 Jose Perez 12ABFFFF 3", "13 Ana FFFFFFFF 1"}, Titulares)
     End Sub
 
-    ' MAG and MAR: Ctrl023 refuses to export onto the working database, then copies the
-    ' configuration tables into a new .mdb; Ctrl024 puts that copy back over the tables changed since.
+    ' MAG and MAR: Ctrl023 refuses to export onto the working database, named alone or by the full
+    ' path its dialog gives, then copies the configuration tables into a new .mdb; Ctrl024 refuses
+    ' the working database as its source and puts that copy back over the tables changed since.
     <Fact>
     Public Sub MAG_MAR_Ctrl023_exports_the_configuration_and_Ctrl024_imports_it_back()
         Preparar_Base()
         Ejecutar("DatsysNet.mdb", "Insert into FTag (xTag, xName) values (12, 'Jose')")
         Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Acme' where xCode = 3")
         Using Operador As New Conductor()
-            For Each Destino As String In {"DatsysNet.mdb", "copia.mdb"}
+            For Each Destino As String In {"DatsysNet.mdb", System.IO.Path.GetFullPath("DatsysNet.mdb"), "copia.mdb"}
                 Con_Archivo(New LorviVel.Ctrl023, Destino)
             Next
             Assert.Equal("Jose", CStr(Tabla("copia.mdb", "Select xName from FTag").Rows(0)!xName))
+            Con_Archivo(New LorviVel.Ctrl024, System.IO.Path.GetFullPath("DatsysNet.mdb"))
+            Assert.Equal("Jose", CStr(Tabla("DatsysNet.mdb", "Select xName from FTag").Rows(0)!xName))
             Ejecutar("DatsysNet.mdb", "Delete from FTag")
             Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'Otra' where xCode = 3")
             Con_Archivo(New LorviVel.Ctrl024, "copia.mdb")
-            Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl023", 25), LorviVel.LorviVel.Mensaje("Ctrl023", 24), LorviVel.LorviVel.Mensaje("Ctrl024", 3)}, Operador.Mensajes)
+            Assert.Equal({LorviVel.LorviVel.Mensaje("Ctrl023", 25), LorviVel.LorviVel.Mensaje("Ctrl023", 25), LorviVel.LorviVel.Mensaje("Ctrl023", 24), LorviVel.LorviVel.Mensaje("Ctrl024", 3)}, Operador.Mensajes)
         End Using
         Assert.Equal("Jose", CStr(Tabla("DatsysNet.mdb", "Select xName from FTag where xTag = 12").Rows(0)!xName))
         Assert.Equal("Acme", CStr(Tabla("DatsysNet.mdb", "Select xText1 from FConfig where xCode = 3").Rows(0)!xText1))

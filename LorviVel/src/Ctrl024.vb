@@ -1,20 +1,20 @@
 Partial Class Ctrl024
 
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl024
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl024
         Get
             ' A disposed instance is replaced, so the property returns a usable form even after
             ' the previous one was closed.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 ' True only while the constructor runs.
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl024()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal value As Ctrl023)
+        Set(ByVal value As Ctrl024)
             m_vb6FormDefInstance = value
         End Set
     End Property
@@ -120,9 +120,11 @@ Partial Class Ctrl024
         Call Deshabilitar_Botones()
 
         Dim Con2 As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & TextBox1.Text)
-        ' A file equal to BASE_DATOS, compared without regard to case, is not copied, because
-        ' emptying the tables would also empty the source.
-        If UCase(TextBox1.Text) = UCase(BASE_DATOS) Then
+        ' A file equal to BASE_DATOS, compared as full paths without regard to case, is not copied,
+        ' because emptying the tables would also empty the source.
+        If UCase(System.IO.Path.GetFullPath(Replace(TextBox1.Text, "\", "/"))) = UCase(System.IO.Path.GetFullPath(Replace(BASE_DATOS, "\", "/"))) Then
+            Call Habilitar_Botones()
+            Exit Sub
         Else
 
             Call Reloj(Me)
@@ -478,20 +480,30 @@ MalPath:
         Error_Renamed = (Error_Renamed + 1)
         If Error_Renamed < 20 Then
             ' Both connections are closed and reopened before Resume runs the failing statement
-            ' again.
+            ' again. A reopen that fails is left to the next retry.
+            Call Reabrir_Conexiones(Con2, Con)
+
+            Resume
+        End If
+
+        Barra1.Visible = False
+        Con2.Close()
+        Con.Close()
+        Call Habilitar_Botones()
+        Call Flecha(Me)
+        ' Shows the step that gave up, with its error number in the title.
+        MsgBox(Mensaje("Ctrl023", 25) & "P: " & Paso, MsgBoxStyle.Information, Err.Number & " - " & Me.Text)
+    End Sub
+
+    Private Sub Reabrir_Conexiones(ByVal Con2 As OleDb.OleDbConnection, ByVal Con As OleDb.OleDbConnection)
+        Try
             Con2.Close()
             Con.Close()
             Call Esperar(1)
             Con2.Open()
             Con.Open()
-
-            Resume
-        End If
-
-        Call Habilitar_Botones()
-        Call Flecha(Me)
-        ' Shows the step that gave up, with its error number in the title.
-        MsgBox(Mensaje("Ctrl023", 25) & "P: " & Paso, MsgBoxStyle.Information, Err.Number & " - " & Me.Text)
+        Catch
+        End Try
     End Sub
 
     Private Sub Habilitar_Botones()
