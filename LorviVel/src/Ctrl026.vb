@@ -68,6 +68,7 @@ Friend Class Ctrl026
 
     Private Sub Grabar_Registro()
         Dim Rta As Double
+        Dim Tr As OleDbTransaction = Nothing
         '==============================
 
         If MsgBox(Mensaje(Me.Name, 2), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Me.Text) = vbNo Then
@@ -81,10 +82,12 @@ Friend Class Ctrl026
         Call Deshabilitar_Controles()
         '============================
         Db.Open()
+        Tr = Db.BeginTransaction()
         ' The site's existing rows are deleted first, so the insert below leaves exactly one
         ' FPassGroupEx row per site, which is the one Leer_Registro reads back.
         Criterio = "Delete from FPassGroupEx Where xSite = " & Valor(ComboBox2.Text)
         Dim CMD As New OleDbCommand(Criterio, Db)
+        CMD.Transaction = Tr
         Rta = CMD.ExecuteNonQuery()
         '==========================
         Criterio = "Select * from FPassGroupEx Where xSite = " & Valor(ComboBox2.Text)
@@ -95,9 +98,12 @@ Friend Class Ctrl026
         FPassGroupEx.Clear()
         '===================
         Da.SelectCommand.CommandText = Criterio
+        Da.SelectCommand.Transaction = Tr
         Dim cbPCE As New OleDbCommandBuilder(Da)
         Da.UpdateCommand = cbPCE.GetUpdateCommand
         Da.InsertCommand = cbPCE.GetInsertCommand
+        Da.UpdateCommand.Transaction = Tr
+        Da.InsertCommand.Transaction = Tr
         '========================================
         Da.Fill(FPassGroupEx)
         '====================
@@ -113,6 +119,8 @@ Friend Class Ctrl026
         FPassGroupEx.Tables(0).Rows.Add(FilaP)
         '=====================================
         Da.Update(FPassGroupEx)
+        Tr.Commit()
+        Tr = Nothing
         '======================
         Db.Close()
         '=========
@@ -140,6 +148,8 @@ Friend Class Ctrl026
 ' On error GrupoEntrada keeps its old value, so closing will offer to save again.
 Err_Grabar:
         '======
+        If Not Tr Is Nothing Then Tr.Rollback()
+        Db.Close()
         Call Habilitar_Controles()
         '========================
         Call Visualizar_Error(Me.Name & " - Grab. ")
@@ -166,7 +176,11 @@ Err_Grabar:
         FPassGroupEx.Clear()
         '===================
         Da.SelectCommand.CommandText = Criterio
-        Da.Fill(FPassGroupEx)
+        Try
+            Da.Fill(FPassGroupEx)
+        Finally
+            Db.Close()
+        End Try
         '====================
 
         If FPassGroupEx.Tables(0).Rows.Count <> 0 Then
