@@ -152,7 +152,7 @@ Err_Renamed:
             For K = 436 To 454
                 Bloque = ""
                 LorviVelF.Leer_Bloque(Valor(ComboSites.Text), K, Bloque)
-                If Trim(Bloque) = "ERROR" Or Trim(Bloque) = "" Then Exit Sub
+                If Trim(Bloque) = "ERROR" Or Trim(Bloque) = "" Then Habilitar_Controles() : Exit Sub
 
                 Bloque1 = Bloque1 & Bloque
             Next K
@@ -226,6 +226,7 @@ Err_Renamed:
         Habilitar_Controles()
         Flecha(Me)
         MsgBox("Grab. Vis:" & Err.Description & " Process: " & I_Sub, MsgBoxStyle.Information, Err.Number & " " & I)
+        Db.Close()
         Exit Sub
     End Sub
     Private Sub Salir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Salir.Click
@@ -352,7 +353,7 @@ Err_Renamed:
             For I = 436 To 454
                 Bloque1 = ""
                 LorviVelF.Leer_Bloque(Valor(ComboSites.Text), I, Bloque1)
-                If Trim(Bloque1) = "ERROR" Then Exit Sub
+                If Trim(Bloque1) = "ERROR" Then Barra.Visible = False : GoTo Error_Grabacion
 
                 Bloque = Bloque & Bloque1
             Next I
@@ -373,11 +374,11 @@ Err_Renamed:
                     Col5 = Mid(Format(Valor(DataGrid1.Item(5, I).Value), "0000"), 1, 2)
                     Col6 = Mid(Format(Valor(DataGrid1.Item(5, I).Value), "0000"), 3, 2)
 
-                    ' Each user owns two characters of Bloque, at positions I*2+1 and I*2+2. Col11
-                    ' keeps everything before them and Col12 everything after. For I = 5, Col11 is
-                    ' characters 1 to 10 and Col12 starts at 13.
-                    Col11 = Mid(Bloque, 1, (I + 1) * 2 - 2)
-                    Col12 = Mid(Bloque, (I + 1) * 2 + 1, 1300)
+                    ' Each user owns two characters of Bloque, at positions N*2+1 and N*2+2, where N
+                    ' is the user code minus 2000. Col11 keeps everything before them and Col12
+                    ' everything after. For N = 5, Col11 is characters 1 to 10 and Col12 starts at 13.
+                    Col11 = Mid(Bloque, 1, (Codigo - 2000 + 1) * 2 - 2)
+                    Col12 = Mid(Bloque, (Codigo - 2000 + 1) * 2 + 1, 1300)
                     Error_Texto = "50 "
                     Bloque = Col11
                     If Trim(DataGrid1.Item(5, I).Value) = "" Then
@@ -444,6 +445,7 @@ Error_Grabacion:
         Error_Texto = "62"
         Habilitar_Controles()
         Flecha(Me)
+        Db.Close()
         Exit Sub
 Err_Renamed:
         Habilitar_Controles()
@@ -465,7 +467,7 @@ Err_Renamed:
 
         ' Column 0 holds the user code and is never edited, so the editor goes to the first date
         ' column instead.
-        If X = 0 Then X = 1
+        If X = 0 Then X = 1 : DataGrid1.CurrentCell = DataGrid1.Rows(Y).Cells(X)
         Columna_Actual = X
         Fila_Actual = Y
 
@@ -529,6 +531,7 @@ Err_Renamed:
                     TextBox1.Focus()
                     Exit Sub
                 End If
+                TextBox1.Text = Format(CDate(TextBox1.Text), "dd/MM/yy")
             End If
         End If
         If (Y = 1 Or Y = 3) And Not TextBox1.Text = "" Then
