@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.Data.OleDb
 Partial Friend Class Ctrl040
 	Inherits System.Windows.Forms.Form
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl040
 	Private Shared m_InitializingDefInstance As Boolean
 	''' <summary>
 	''' One connection serves the whole form. Each method opens it at the start of its database work
@@ -26,16 +26,16 @@ Partial Friend Class Ctrl040
 	''' </summary>
 	Dim SwCambio As Boolean
 
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl040
 		Get
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
 				m_InitializingDefInstance = True
-				m_vb6FormDefInstance = New Ctrl002()
+				m_vb6FormDefInstance = New Ctrl040()
 				m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance
 		End Get
-		Set(ByVal Value As Ctrl002)
+		Set(ByVal Value As Ctrl040)
 			m_vb6FormDefInstance = Value
 		End Set
 	End Property
@@ -295,8 +295,10 @@ Partial Friend Class Ctrl040
         Exit Sub
 
 LlenarArbol_Error:
+        Db.Close()
         Tvw.EndUpdate()
         Tvw.Visible = True
+        MsgBox("Tree Zones: " & Err.Description, MsgBoxStyle.Information, Err.Number)
 
     End Sub
 	
@@ -591,7 +593,7 @@ FGrab_Error:
         End If
         Db.Open()
 
-        Criterio = "Delete from FZones"
+        Criterio = "Delete from FZones Where xSite = " & Valor(ComboSites.Text)
         FComand = New OleDbCommand(Criterio, Db)
         ActPuerta = FComand.ExecuteNonQuery
 
@@ -615,6 +617,9 @@ FGrab_Error:
 
         On Error Resume Next
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
+            If Not Tvw.GetNodeAt(e.X, e.Y) Is Nothing Then
+                Tvw.SelectedNode = Tvw.GetNodeAt(e.X, e.Y)
+            End If
             ' A length over 3 excludes the zone headings. Only door nodes get the menu.
             If Mid(Tvw.SelectedNode.Name, 1, 2) = "PN" And Len(Tvw.SelectedNode.Name) > 3 Then
                 M1.Visible = True
