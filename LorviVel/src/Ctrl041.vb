@@ -207,9 +207,12 @@ Friend Class Ctrl041
         End With
         Flecha(Me)
         Habilitar_Controles()
+        Me.Timer1.Enabled = True
         Me.TextBox1.Focus()
         Exit Sub
 L0:
+        Db.Close()
+        Flecha(Me)
         Habilitar_Controles()
         Visualizar_Error("Ctrl041 - Config. Cols.")
     End Sub
@@ -635,6 +638,7 @@ L0:
         Exit Sub
 L0:
         MsgBox("Process 1: " & VB.Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
+        FileClose(1)
         Db.Close()
         Barra1.Visible = False
 
@@ -743,6 +747,7 @@ L0:
         Barra1.Visible = False
         Db.Close()
         If Not miapp Is Nothing Then
+            miapp.DisplayAlerts = False
             miapp.Quit()
             miapp = Nothing
         End If
