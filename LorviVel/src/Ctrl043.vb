@@ -945,6 +945,7 @@ Salir_Crear_Pdf:
 
 Salir_Crear_Txt:
 
+        FileClose(1)
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         ' Keeps the shared connection closable for the next export after a failure.
@@ -1344,6 +1345,7 @@ Salir_Crear_Xls:
 
         ' A failure may leave the hidden Excel instance open, so it is asked to quit here as well.
         If Not app Is Nothing Then
+            app.DisplayAlerts = False
             app.Quit()
             app = Nothing
         End If
