@@ -317,7 +317,7 @@ Friend Class Ctrl053
         Dim FTag As New DataSet
         Dim I As Integer
         Dim Criterio As String
-        On Error Resume Next
+        On Error GoTo Err_Renamed
 
         DataGrid1.Rows.Clear()
 
@@ -384,6 +384,11 @@ Friend Class Ctrl053
         Db.Close()
 
         SwCambio = False
+        Exit Sub
+
+Err_Renamed:
+        Db.Close()
+        Visualizar_Error("Ctrl053 - Iniciar Grid - Process: " & CampoSort)
     End Sub
 
     Private Sub Configurar_Columnas()
@@ -452,7 +457,7 @@ Friend Class Ctrl053
 
             Barra.Value = Barra.Value + 1
 
-            If Trim(Dato) = "ERROR" Then Exit Sub
+            If Trim(Dato) = "ERROR" Then GoTo Fin_Lectura
 
             Bloque = Bloque & Dato
 
@@ -471,7 +476,7 @@ Friend Class Ctrl053
 
             Barra.Value = Barra.Value + 1
 
-            If Trim(Dato) = "ERROR" Then Exit Sub
+            If Trim(Dato) = "ERROR" Then GoTo Fin_Lectura
 
             ' The user number is the 16 bits of characters 44 and 45. A zero leaves ComboBox4 on
             ' its placeholder entry.
@@ -548,7 +553,7 @@ Friend Class Ctrl053
 
             Barra.Value = Barra.Value + 1
 
-            If Trim(Dato) = "ERROR" Then Exit Sub
+            If Trim(Dato) = "ERROR" Then GoTo Fin_Lectura
 
             Dim Door, Num As Double
             ' This is the inverse of the packing in Grabar. The low 5 bits are the door and the
@@ -557,8 +562,11 @@ Friend Class Ctrl053
             Num = Pasar_Bits_A_Numero(Mid(Pasar_Ascii_a_8_Bits(Asc(Mid(Dato, 13, 1))), 1, 3)) + 1
 
 
-            If Door <> 0 Then
-                SW_Existe = False
+            SW_Existe = False
+            If Door = 0 Then
+                ComboBox13.SelectedIndex = 0
+                SW_Existe = True
+            Else
                 ' buscamos si existe la puerta en el combo
                 For J = 0 To ComboBox13.Items.Count - 1
                     If Valor(ComboBox13.Items(J)) = Door Then
@@ -594,7 +602,7 @@ Friend Class Ctrl053
 
             Barra.Value = Barra.Value + 1
 
-            If Trim(Dato) = "ERROR" Then Exit Sub
+            If Trim(Dato) = "ERROR" Then GoTo Fin_Lectura
 
             ' Block 7 uses the same one-digit-per-half layout. Characters 5 and 6 hold the monthly
             ' reset hour and minute, character 7 the day and character 8 the month.
@@ -628,7 +636,7 @@ Friend Class Ctrl053
                 Barra.Value = Barra.Value + 1
                 Leer_Bloque(Valor(ComboBox2.Text), I, Dato)
 
-                If Trim(Dato) = "ERROR" Then Exit Sub
+                If Trim(Dato) = "ERROR" Then GoTo Fin_Lectura
 
                 Bloque = Bloque & Dato
             Next I
@@ -770,6 +778,7 @@ Siguiente_I2:
                 CheckBox8.ThreeState = False
                 CheckBox8.Checked = False
             End If
+Fin_Lectura:
             Barra.Visible = False
         End If
 
@@ -835,7 +844,7 @@ Err_Renamed:
         ' Buscar el grado del sitio
         Leer_Bloque(Valor(ComboBox2.Text), 387, Bloque)
 
-        If Trim(Bloque) = "ERROR" Then Exit Sub
+        If Trim(Bloque) = "ERROR" Then GoTo Fin_Grabar
 
         Bloque_Completo = Bloque_Completo & Bloque
 
@@ -845,7 +854,7 @@ Err_Renamed:
 
         Grabar_Bloque(Valor(ComboBox2.Text), 387, Bloque_Completo)
 
-        If Error_Grabar_Datos Then Exit Sub
+        If Error_Grabar_Datos Then GoTo Fin_Grabar
 
         Campo = "03"
         Bloque_Completo = ""
@@ -855,7 +864,7 @@ Err_Renamed:
         For I = 456 To 502
             Leer_Bloque(Valor(ComboBox2.Text), I, Bloque)
 
-            If Trim(Bloque) = "ERROR" Then Exit Sub
+            If Trim(Bloque) = "ERROR" Then GoTo Fin_Grabar
 
             Bloque_Completo = Bloque_Completo & Bloque
         Next I
@@ -894,7 +903,7 @@ Err_Renamed:
             ' failed write stops the remaining blocks.
             Grabar_Bloque(Valor(ComboBox2.Text), I + 456, Mid(Bloque_Completo, (I * 64) + 1, 64))
 
-            If Error_Grabar_Datos Then Exit Sub
+            If Error_Grabar_Datos Then GoTo Fin_Grabar
         Next I
 
         Dim Direccion As Double
@@ -904,7 +913,7 @@ Err_Renamed:
         'usuario
         Leer_Bloque(Valor(ComboBox2.Text), 6, BloqueTag)
 
-        If Trim(BloqueTag) = "ERROR" Then Exit Sub
+        If Trim(BloqueTag) = "ERROR" Then GoTo Fin_Grabar
 
         Numero = Valor(ComboBox4.Text)
         Datox = Pasar_Ascii_a_16_Bits(Numero)
@@ -918,7 +927,7 @@ Err_Renamed:
 
         Grabar_Bloque(Valor(ComboBox2.Text), 6, BloqueTag)
 
-        If Error_Grabar_Datos Then Exit Sub
+        If Error_Grabar_Datos Then GoTo Fin_Grabar
 
         Direccion = 435
         Campo = "13x002"
@@ -926,7 +935,7 @@ Err_Renamed:
         'puerta de borrado antipass y relé
         Leer_Bloque(Valor(ComboBox2.Text), Direccion, BloqueTag)
 
-        If Trim(BloqueTag) = "ERROR" Then Exit Sub
+        If Trim(BloqueTag) = "ERROR" Then GoTo Fin_Grabar
 
         Dim Num As Double
         Dim Puerta As Double
@@ -949,7 +958,7 @@ Err_Renamed:
 
         Grabar_Bloque(Valor(ComboBox2.Text), Direccion, BloqueTag)
 
-        If Error_Grabar_Datos Then Exit Sub
+        If Error_Grabar_Datos Then GoTo Fin_Grabar
 
         Campo = "12"
 
@@ -981,7 +990,7 @@ Err_Renamed:
         ' above are kept. Characters 48 and 49 hold hour and minute, one decimal digit per 4-bit
         ' half, and character 50 holds the weekday mask. For example, 07:30 gives "0000"&"0111"
         ' and "0011"&"0000".
-        If Trim(BloqueTag) = "ERROR" Then Exit Sub
+        If Trim(BloqueTag) = "ERROR" Then GoTo Fin_Grabar
 
         'borrado antipassback
         'Byte 48 datos de la semana y fecha de borrado
@@ -995,7 +1004,7 @@ Err_Renamed:
 
         Grabar_Bloque(Valor(ComboBox2.Text), 6, BloqueTag)
 
-        If Error_Grabar_Datos Then Exit Sub
+        If Error_Grabar_Datos Then GoTo Fin_Grabar
 
         'grabación de la frecuencia de borrado de antipassback
         Campo = "14"
@@ -1015,7 +1024,7 @@ Err_Renamed:
         BloqueTag = ""
         Leer_Bloque(Valor(ComboBox2.Text), 7, BloqueTag)
 
-        If Trim(BloqueTag) = "ERROR" Then Exit Sub
+        If Trim(BloqueTag) = "ERROR" Then GoTo Fin_Grabar
 
         BloqueTag = Mid(BloqueTag, 1, 4) & _
                     Chr(Pasar_Bits_A_Numero(Pasar_Ascii_a_4_Bits(Valor(Mid(Datoz, 1, 1))) & _
@@ -1035,15 +1044,17 @@ Err_Renamed:
 
         Grabar_Bloque(Valor(ComboBox2.Text), 7, BloqueTag)
 
-        If Error_Grabar_Datos Then Exit Sub
+        If Error_Grabar_Datos Then GoTo Fin_Grabar
         SwCambio = False
         MsgBox(Mensaje(Me.Name, 103), MsgBoxStyle.Information, Me.Name)
 
+Fin_Grabar:
         Barra.Visible = False
         Habilitar_Controles()
         Exit Sub
 
 Err_Renamed:
+        Db.Close()
         Habilitar_Controles()
         Visualizar_Error("Ctrl053 - Grab. - Process: " & Campo)
     End Sub
@@ -1085,6 +1096,7 @@ Err_Renamed:
         Y = DataGrid1.CurrentCellAddress.Y
         X = DataGrid1.CurrentCellAddress.X
 
+        If DataGrid1.CurrentCell Is Nothing Then Exit Sub
         Y = DataGrid1.CurrentCell.RowIndex
         X = DataGrid1.CurrentCell.ColumnIndex
 
@@ -1129,7 +1141,7 @@ Err_Renamed:
         If e.Button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
         ' Only columns 2-9 hold relay flags. Any left click below the header marks the form as
         ' changed.
-        If DataGrid1.CurrentCellAddress.X >= 2 And DataGrid1.CurrentCellAddress.X <= 9 Then
+        If DataGrid1.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell And DataGrid1.CurrentCellAddress.X >= 2 And DataGrid1.CurrentCellAddress.X <= 9 Then
             If DataGrid1.Item(DataGrid1.CurrentCellAddress.X, DataGrid1.CurrentCellAddress.Y).Value = True Then
                 DataGrid1.Item(DataGrid1.CurrentCellAddress.X, DataGrid1.CurrentCellAddress.Y).Value = False
             Else
