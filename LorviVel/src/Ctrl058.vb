@@ -3,7 +3,7 @@ Partial Friend Class Ctrl058
 
 #Region "Declarar Variables"
     'UPGRADE_NOTE: El objeto ctrl058 no puede establecerse en su valor predeterminado en Visual Basic .NET. Haga clic aquí si desea más información.
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl058
     Private Shared m_InitializingDefInstance As Boolean
     Dim Db As New OleDb.OleDbConnection(CONEXIONMDB)
     Dim Da As New OleDb.OleDbDataAdapter
@@ -12,16 +12,16 @@ Partial Friend Class Ctrl058
     Dim Criterio As String
     Dim I As Integer       'Contador
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl058
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl058()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl058)
             m_vb6FormDefInstance = Value
         End Set
     End Property
@@ -146,6 +146,7 @@ Partial Friend Class Ctrl058
 
 Mensajes_Errores:
         ' The cursor and controls are restored so the dialog stays usable after a failure.
+        Db.Close()
         Flecha(Me)
         Habilitar_Controles()
         Visualizar_Error("Ctrl058 - Mvtos.")
