@@ -6,7 +6,7 @@ Imports System.IO
 Friend Class Ctrl059
 	Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl059
     Private Shared m_InitializingDefInstance As Boolean
 
     Dim Db As OleDbConnection = New OleDbConnection(CONEXIONMDB)
@@ -14,17 +14,17 @@ Friend Class Ctrl059
     Dim Criterio As String
     Dim I As Integer
 
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl059
         Get
             ' Builds a new form when none exists or the last one was disposed.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl059()
                 m_InitializingDefInstance = False
             End If
             Return m_vb6FormDefInstance
         End Get
-        Set(ByVal value As Ctrl023)
+        Set(ByVal value As Ctrl059)
             m_vb6FormDefInstance = value
         End Set
     End Property
@@ -141,6 +141,7 @@ Friend Class Ctrl059
                         If Separador <> 8 Then
                             MsgBox(Mensaje(Me.Name, 101), MsgBoxStyle.Information, Me.Name)
                             Tagircom.Close()
+                            Call Flecha(Me)
                             Exit Sub
                         End If
                     End If
@@ -148,6 +149,7 @@ Friend Class Ctrl059
                         If Separador <> 10 Then
                             MsgBox(Mensaje(Me.Name, 102), MsgBoxStyle.Information, Me.Name)
                             Tagircom.Close()
+                            Call Flecha(Me)
                             Exit Sub
                         End If
                     End If
@@ -258,6 +260,7 @@ Friend Class Ctrl059
 
         Barra1.Value = 0
         Barra1.Visible = False
+        Call Flecha(Me)
         MsgBox(Mensaje(Me.Name, 3), MsgBoxStyle.Information, Me.Text)
         Exit Sub
 
@@ -267,6 +270,8 @@ Error_Importar_Datos:
         If Err.Number = 3022 Then
             Resume Next
         End If
+        If Not Tagircom Is Nothing Then Tagircom.Close()
+        conex.Close()
         Call Flecha(Me)
         Close()
         If Err.Number = 62 Then
