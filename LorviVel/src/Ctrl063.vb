@@ -396,6 +396,7 @@ Falla:
         End With
         Exit Sub
 Falla:
+        FileClose(1)
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
