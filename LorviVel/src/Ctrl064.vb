@@ -135,19 +135,20 @@ Partial Class Ctrl064
 
 
             Nombre = dt.Rows(i).Item("TABLE_NAME").ToString()
+            dr = Nothing
             Label4.Text = Nombre
             dtData = New DataSet
-            Criterio = "Select * from " & Nombre
+            Criterio = "Select * from [" & Nombre & "]"
             cnCon1 = New OleDb.OleDbDataAdapter(Criterio, conAXL)
             cnCon1.Fill(dtData, Nombre)
 
-            Criterio = "Select * from " & Nombre
+            Criterio = "Select * from [" & Nombre & "]"
             cnCon2 = New OleDb.OleDbDataAdapter(Criterio, conAXL)
             dtData2.Clear()
             cnCon2.SelectCommand.CommandText = Criterio
             cnCon2.Fill(dtData2)
 
-            Criterio = "Select * from " & Nombre
+            Criterio = "Select * from [" & Nombre & "]"
             cnCon3 = New OleDb.OleDbDataAdapter(Criterio, conMDB)
             dtData3.Clear()
             cnCon3.SelectCommand.CommandText = Criterio
@@ -208,15 +209,17 @@ Partial Class Ctrl064
         Close()
 
         Exit Sub
-' Error 5 is skipped with Resume Next. If it comes from Update, the unsaved row is first removed
+' Error 5 while a row is copied (a column the destination lacks, such as xSite of FTag, or a failed
+' Update) is skipped with Resume Next. If it comes from Update, the unsaved row is first removed
 ' so later Update calls do not retry it.
 merror:
-        If Err.Number = 5 Then
+        If Err.Number = 5 AndAlso Not dr Is Nothing Then
             If bValor Then
                 dtData3.Tables(0).Rows.Remove(dr)
             End If
             Resume Next
         End If
+        If Not conAXL Is Nothing Then conAXL.Close()
         Command1.Enabled = True
         Command2.Enabled = True
         Flecha(Me)
