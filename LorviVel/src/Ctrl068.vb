@@ -5,7 +5,7 @@ Imports System.Data.OleDb
 ''' </summary>
 Friend Class Ctrl068
     Inherits System.Windows.Forms.Form
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl068
     Private Shared m_InitializingDefInstance As Boolean
     ''' <summary>
     ''' Db is shared by Iniciar_Campos, Leer_Registro and Grabar_Planes. Each of them opens and
@@ -22,16 +22,16 @@ Friend Class Ctrl068
     Dim SwPrim As Boolean
     Dim SwCambio As Boolean
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl068
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl068()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl068)
             m_vb6FormDefInstance = Value
         End Set
     End Property
