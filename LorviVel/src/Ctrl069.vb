@@ -413,6 +413,7 @@ Friend Class Ctrl069
 ' On any error the tree is shown again and the status timer restarted, so the screen keeps polling
 ' after a failed load.
 L0:
+        Db.Close()
         Flecha(Me)
         Tvw.Visible = True
         Sw_Pulsado = False
@@ -556,6 +557,7 @@ L0:
         End If
 
         If e.Button = MouseButtons.Right Then
+            Tvw.SelectedNode = Tvw.GetNodeAt(e.X, e.Y)
             If Valor(VB.Mid(Tvw.SelectedNode.Name, 1, 2)) = 0 Then : Exit Sub : End If
             SwOcupado = True
             ' Every item is hidden first, and then only the ones for the node kind at position 6
@@ -857,6 +859,7 @@ L0:
         ' back on at the end. Ticks are skipped entirely while SwOcupado is set by any other
         ' operation.
         TimerStsReles.Enabled = False
+        Try
         ' Columns and rows are rebuilt on every tick, so grid rows not written by Refrescar_Reles
         ' show blank rather than keeping earlier entries.
         Configurar_Columnas()
@@ -875,8 +878,12 @@ L0:
             ' this same site.
             Refrescar_Entradas(Central)
         Next
+        Catch
+            ' A failed tick is left for the next one, so polling goes on.
+        Finally
         Db.Close()
         TimerStsReles.Enabled = True
+        End Try
     End Sub
 
     ''' <summary>
@@ -1109,6 +1116,7 @@ L0:
         If Sw_Rele Then
             Tvw.SelectedNode.Text = Trim(TextBox1.Text)
             Db.Open()
+            Try
             ' The relay digit at position 7 picks the column, e.g. "03107R2" updates xNameRele2 of
             ' site 3, door 7.
             ActionDB = "Update FDoor Set xNameRele" & Mid(Tvw.SelectedNode.Name, 7, 1) & " = ? "
@@ -1116,41 +1124,48 @@ L0:
             cmd = New OleDbCommand(ActionDB, Db)
             cmd.Parameters.AddWithValue("@Texto", Trim(TextBox1.Text))
             Registros = cmd.ExecuteNonQuery()
-
+            Finally
             Db.Close()
+            End Try
         End If
         If Sw_Entrada Then
             Tvw.SelectedNode.Text = Trim(TextBox1.Text)
             Db.Open()
+            Try
             ActionDB = "Update FDoor Set xNameES" & Mid(Tvw.SelectedNode.Name, 7, 1) & " = ? "
             ActionDB = ActionDB & " Where xSite = " & Valor(Mid(Tvw.SelectedNode.Name, 1, 2)) & " and xDoor = " & Valor(Mid(Tvw.SelectedNode.Name, 4, 2))
             cmd = New OleDbCommand(ActionDB, Db)
             cmd.Parameters.AddWithValue("@Texto", Trim(TextBox1.Text))
             Registros = cmd.ExecuteNonQuery()
-
+            Finally
             Db.Close()
+            End Try
         End If
         If Sw_Comentario Then
             Tvw.SelectedNode.Text = Trim(TextBox1.Text)
             Db.Open()
+            Try
             ActionDB = "Update FDoor Set xComent = ? "
             ActionDB = ActionDB & " Where xSite = " & Valor(Mid(Tvw.SelectedNode.Name, 1, 2)) & " and xDoor = " & Valor(Mid(Tvw.SelectedNode.Name, 4, 2))
             cmd = New OleDbCommand(ActionDB, Db)
             cmd.Parameters.AddWithValue("@Texto", Trim(TextBox1.Text))
             Registros = cmd.ExecuteNonQuery()
-
+            Finally
             Db.Close()
+            End Try
         End If
         If Sw_Camara Then
             Tvw.SelectedNode.Text = Trim(TextBox1.Text)
             Db.Open()
+            Try
             ActionDB = "Update FDoor Set xCamera = ? "
             ActionDB = ActionDB & " Where xSite = " & Valor(Mid(Tvw.SelectedNode.Name, 1, 2)) & " and xDoor = " & Valor(Mid(Tvw.SelectedNode.Name, 4, 2))
             cmd = New OleDbCommand(ActionDB, Db)
             cmd.Parameters.AddWithValue("@Texto", Trim(TextBox1.Text))
             Registros = cmd.ExecuteNonQuery()
-
+            Finally
             Db.Close()
+            End Try
         End If
     End Sub
 
