@@ -247,6 +247,7 @@ Finx:
         Flecha(Me)
         ' Comp names the last step reached, and J names the recorder being read.
         MsgBox("Grab. Vid.:" & Err.Description & " Process: " & Comp, MsgBoxStyle.Information, Err.Number & " " & J)
+        Db.Close()
     End Sub
 
     Private Sub Salir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Salir.Click
