@@ -641,6 +641,7 @@ Err_Crear_Pdf:
         Exit Sub
 
 Err_Crear_Txt:
+        FileClose(1)
         Habilitar_Botones()
 
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
