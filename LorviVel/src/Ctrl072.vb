@@ -686,6 +686,7 @@ error_Renamed:
 error_Renamed:
         Call Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
+        FileClose(1)
         Db.Close()
         Barra1.Visible = False
     End Sub
