@@ -693,7 +693,7 @@ Error_:
 ' place.
 Error_:
         Habilitar_Controles()
-        MiTransaction.Rollback()
+        If MiTransaction IsNot Nothing AndAlso MiTransaction.Connection IsNot Nothing Then MiTransaction.Rollback()
         Flecha(Me)
         MsgBox("Grab. Groups: " & Err.Description & " Process: " & Te, MsgBoxStyle.Information, Err.Number & " " & I)
 
@@ -939,6 +939,7 @@ Error_:
 
         ' TopRow tracks the first visible row for Posicionar_Celda. If the editor's row scrolls
         ' out of range, the error is ignored.
+        If e.ScrollOrientation = ScrollOrientation.HorizontalScroll Then Exit Sub
         TopRow = TopRow + e.NewValue - e.OldValue
 
         If TextBox1.Visible = True Then

@@ -135,12 +135,15 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
+        ' A transaction that has ended belongs to no connection any more, as in ADO.NET.
         Public Overrides Sub Commit()
             Sqlite.Commit()
+            Conexion = Nothing
         End Sub
 
         Public Overrides Sub Rollback()
             Sqlite.Rollback()
+            Conexion = Nothing
         End Sub
 
     End Class
