@@ -57,6 +57,7 @@ Friend Class Ctrl074
 
         Err.Clear()
         Db.Open()
+        Try
 
         ' The descending date order keeps each month's rows together; in any other order a month
         ' would appear as several nodes.
@@ -84,11 +85,13 @@ Friend Class Ctrl074
             ' Image index 3 marks a movement, while 0 marks a month and 2 the root.
             Status = 3
             Idd = Trim(Validar(FTabla.Tables(0).Rows(I).Item("xId")))
-            TNodo.Nodes.Add("M" & Format(FTabla.Tables(0).Rows(I).Item("xDate"), "yyyymmddHHMMSS") & Idd, Format(FTabla.Tables(0).Rows(I).Item("xDate"), "dd/MM/yy HH:mm:ss") & " " & Idd & " - " & Format(Valor(Validar(FTabla.Tables(0).Rows(I).Item("xDoor"))), "00"), Status)
+            TNodo.Nodes.Add("M" & Format(FTabla.Tables(0).Rows(I).Item("xDate"), "yyyyMMddHHmmss") & Idd, Format(FTabla.Tables(0).Rows(I).Item("xDate"), "dd/MM/yy HH:mm:ss") & " " & Idd & " - " & Format(Valor(Validar(FTabla.Tables(0).Rows(I).Item("xDoor"))), "00"), Status)
             TNodo.ExpandAll()
             Fecha1 = Fecha2
         Next I
+        Finally
         Db.Close()
+        End Try
         Tvw.EndUpdate()
         Tvw.Nodes(0).Expand()
         Flecha(Me) : Tvw.Visible = True
