@@ -1,17 +1,17 @@
 Friend Class Ctrl077
     Inherits System.Windows.Forms.Form
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl077
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl077
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl077()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl077)
             m_vb6FormDefInstance = Value
         End Set
     End Property
@@ -118,6 +118,7 @@ Friend Class Ctrl077
         DataAdapterGrupos.SelectCommand.CommandText = SQLenlaces
         DataAdapterGrupos.Fill(dataSetGrupos)
         If dataSetGrupos.Tables(0).Rows.Count = 0 Then
+            Cn.Close()
             MsgBox(Mensaje(Me.Name, 5), MsgBoxStyle.OkOnly)
         Else
             If dataSetGrupos.Tables(0).Rows.Count <> 0 Then
@@ -233,6 +234,7 @@ Proximo:
 ' Any runtime error lands here. The remaining readers are not written, and the form stays open
 ' with the buttons enabled again.
 xError:
+        Cn.Close()
         Habilitar_Botones()
         MsgBox(Mensaje("Ctrl011", 5), MsgBoxStyle.Information, Me.Text)
         Exit Sub
