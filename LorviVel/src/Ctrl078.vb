@@ -333,6 +333,7 @@ MyError:
 MyError:
         Habilitar_Botones()
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, vbCritical, Me.Name)
+        FileClose(1)
         Db.Close()
         Barra1.Visible = False
     End Sub
