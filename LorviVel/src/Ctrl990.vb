@@ -100,7 +100,12 @@ Friend Class Ctrl990
                 Fin_Linea = Mid(Fin_Linea, InStr(Fin_Linea, ".") + 1, Len(Fin_Linea))
             End If
             i = i + 1
-            lpBytesW(i) = CByte(Convert.ToInt32(Numero_Char, 16))
+            Try
+                lpBytesW(i) = CByte(Convert.ToInt32(Numero_Char, 16))
+            Catch ex As Exception
+                MsgBox("El valor hexadecimal no es válido: " & Numero_Char, MsgBoxStyle.Information, "Información")
+                Exit Sub
+            End Try
         Loop
 
 
@@ -118,6 +123,7 @@ Friend Class Ctrl990
         lpdwBytesToSendR = 75
 
         txtRcv.Text = ""
+        txtRcvHex.Text = ""
 
         ' The buffer is filled with 75 spaces, so any byte the device does not return still shows
         ' as a space (20 in hex).
@@ -179,6 +185,7 @@ Friend Class Ctrl990
         lpdwBytesToSendR = 75
         lpBytesW = myAsciiEncoding.GetBytes(Space(75))
         txtRcv.Text = ""
+        txtRcvHex.Text = ""
         Resultado = WinUsbDemo.WinUsbDevice.WinUsb_ReadPipe(myWinUsbDevice.myDevInfo.winUsbHandle, myWinUsbDevice.myDevInfo.bulkInPipe, lpBytesW, lpdwBytesToSendR, lpdwBytesRead, System.IntPtr.Zero)
         If Resultado = False Then
             MsgBox("Ha surgido un problema al leer información del USB", MsgBoxStyle.Information, "Información")
