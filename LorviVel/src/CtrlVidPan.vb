@@ -185,6 +185,7 @@ FinLoad:
         MyDataSetVid.Clear()
         MydataVgrabado.SelectCommand.CommandText = strCnx
         MydataVgrabado.Fill(MyDataSetVid)
+        MibdVido.Close()
         IP = "" : Puerto = "" : Usuario = "" : Pw = "" : Puertohttp = ""
         SwProceso = "05"
         ' With no recorder row there is nothing to connect to, so the dialog closes.
@@ -239,6 +240,7 @@ FinLoad:
         Exit Sub
 
 FinView_Video:
+        MibdVido.Close()
     End Sub
     ''' <summary>
     ''' This has no Handles clause; Timer1_Tick calls it when replay passes the window end.
