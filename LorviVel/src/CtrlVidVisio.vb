@@ -129,6 +129,7 @@ Err_Tick:
         Ds.Clear()
         DTFuncionario.SelectCommand.CommandText = ConsultaFvid
         DTFuncionario.Fill(Ds)
+        ConexionD.Close()
         IP = ""
         Puerto = ""
         Usuario = ""
@@ -184,8 +185,12 @@ Err_Tick:
         lblVideo.Text = Mensaje("Ctrl069", 1) & " " & Grabador_General & " / " & Camara_General
         Me.Text = lblVideo.Text
         Exit Sub
-' Any error ends playback setup with no message, and the form stays open.
+' Any error ends playback setup with a message, and the form closes.
 Err_Play:
+        ConexionD.Close()
+        Timer1.Enabled = False
+        MsgBox(Mensaje("CtrlVid", 1), MsgBoxStyle.Information, Me.Name)
+        Me.Close()
     End Sub
 
 End Class
