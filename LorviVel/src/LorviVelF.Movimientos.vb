@@ -218,6 +218,7 @@ Partial Module LorviVelF
             ' Checked before and after every device read so that a disconnect stops the read
             ' promptly. DoEvents keeps the form responsive and lets the flag change.
             If SW_CONECTADO = False Then
+                Cnx.Close()
                 Exit Sub
             End If
             DoEvents()
@@ -252,6 +253,7 @@ Partial Module LorviVelF
             End If
 
             If SW_CONECTADO = False Then
+                Cnx.Close()
                 Exit Sub
             End If
 
@@ -269,6 +271,7 @@ Partial Module LorviVelF
 
 
             If Trim(BloqueXXX) = "ERROR" Then
+                Cnx.Close()
                 Exit Sub
             End If
 
@@ -292,6 +295,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -302,6 +306,7 @@ Sig00:
                 Tipoxx = "M-11 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -314,6 +319,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -324,6 +330,7 @@ Sig00:
                 Tipoxx = "M-13 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -336,6 +343,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -346,6 +354,7 @@ Sig00:
                 Tipoxx = "M-15 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -358,6 +367,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -368,6 +378,7 @@ Sig00:
                 Tipoxx = "M-17 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -380,6 +391,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -390,6 +402,7 @@ Sig00:
                 Tipoxx = "M-19 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -402,6 +415,7 @@ Sig00:
             Byte1 = Byte1 + 1
             If Byte1 > 64 Then
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -412,6 +426,7 @@ Sig00:
                 Tipoxx = "M-21 Block: " & BloqueIndex + 1
 
                 If Trim(BloqueXXX) = "ERROR" Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -423,6 +438,7 @@ Sig00:
             Partes_Linea = Partes_Linea & LorviVel.Pasar_Ascii_a_8_Bits(Asc(Mid(BloqueXXX, Byte1, 1)))
 
             If SW_CONECTADO = False Then
+                Cnx.Close()
                 Exit Sub
             End If
 
@@ -688,6 +704,7 @@ Sig00:
                         On Error GoTo L2
 
 L3:
+                        On Error GoTo L2
 
                         Tipoxx = "Mx-36"
                         dataAdapter.Update(dataSetX)
@@ -710,6 +727,7 @@ L3:
                 Grabar_Anotacion("Fecha: " & Ano & "/" & Mes & "/" & dia & " " & Horas & ":" & Minutos & ":" & Segundos & " - Tag: " & Tag & " - Periférico: " & Periferico & " - Tipo Mov: " & Tipo_Movimiento)
 
                 If SW_CONECTADO = False Then
+                    Cnx.Close()
                     Exit Sub
                 End If
 
@@ -1031,6 +1049,7 @@ L3:
                     'Fin de la grabación del archivo ini
 
 L4:
+                    On Error GoTo L2
 
                     Tipoxx = "M-36"
                     ' Saves this one row before the next line is decoded.
@@ -1044,6 +1063,7 @@ L4:
             Tipoxx = "M-41"
 
             If SW_CONECTADO = False Then
+                Cnx.Close()
                 Exit Sub
             End If
 
@@ -1072,6 +1092,7 @@ L4:
 
 L2:
         SwErrorMvtos = True
+        Cnx.Close()
 
         ' Err.Number is passed as the title of the message box.
         MsgBox(Err.Description & " Site: " & Sitio & " Mvtos Process: " & Tipoxx, MsgBoxStyle.Information, Err.Number)
