@@ -54,6 +54,7 @@ Partial Module LorviVelF
         ' machine's settings.
         Return System.Text.Encoding.Default.GetString(Result)
 ErrorHandler:
+        DB.Close()
         Call Visualizar_Error("LorviVelF Leer_Estado_Reles")
         Return Leer_Estado_Reles
     End Function
@@ -104,6 +105,7 @@ ErrorHandler:
         Result = Leer_Datos(Sitio, Comando)
         Return System.Text.Encoding.Default.GetString(Result)
 ErrorHandler:
+        DB.Close()
         Call Visualizar_Error("LorviVelF Leer_Estado_Entradas")
         Return Leer_Estado_Entradas
     End Function
@@ -165,6 +167,7 @@ ErrorHandler:
         ' stays "".
         Exit Function
 ErrorHandler:
+        DB.Close()
         Call Visualizar_Error("LorviVelF Leer_Fecha_Hora")
         Return Leer_Fecha_Hora
     End Function
@@ -256,13 +259,15 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         ' Resume runs the failed statement again, with a wait before each retry, until the count
-        ' reaches 15. After that Bloque keeps whatever it last held.
+        ' reaches 15. After that Bloque is set to "ERROR".
         Contador_Errores = Contador_Errores + 1
         If Contador_Errores < 15 Then
             Call Traza("LorviVelF Leer_Bloque: Error Proceso: " & Proceso & " Contador_Errores: " & Contador_Errores & " Err: " & Err.Number & "  " & Err.Description)
             Call Esperar(1)
             Resume
         Else
+            DB.Close()
+            Bloque = "ERROR"
             Call Visualizar_Error("LorviVelF Leer_Bloque. Proceso: " & Proceso)
         End If
     End Sub
