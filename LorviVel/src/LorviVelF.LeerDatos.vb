@@ -375,6 +375,9 @@ Partial Module LorviVelF
         Return Leer_Datos_USBHID
 
 vb1:
+        If Not myHidDevice Is Nothing Then
+            myHidDevice.CloseDevice()
+        End If
         Respuesta(0) = Asc("@")
         Respuesta(1) = Asc("E")
         Respuesta(2) = Asc("6")
