@@ -9,15 +9,18 @@ Partial Module LorviVelF
         Dim r As DataRow
         Dim ID_Perif As String = Format(Periferico, "00")
 
-        cn.Open()
-        Dim sel As String = "Select * from FSites Where xSite = ?"
-        dp = New OleDbDataAdapter(sel, cn)
-        ds.Clear()
-        dp.SelectCommand.CommandText = sel
-        ' CInt throws if Sitio is not numeric.
-        dp.SelectCommand.Parameters.AddWithValue("@xSite", CInt(Sitio))
-        dp.Fill(ds)
-        cn.Close()
+        Try
+            cn.Open()
+            Dim sel As String = "Select * from FSites Where xSite = ?"
+            dp = New OleDbDataAdapter(sel, cn)
+            ds.Clear()
+            dp.SelectCommand.CommandText = sel
+            ' CInt throws if Sitio is not numeric.
+            dp.SelectCommand.Parameters.AddWithValue("@xSite", CInt(Sitio))
+            dp.Fill(ds)
+        Finally
+            cn.Close()
+        End Try
         ' If the site has no row in FSites, nothing is sent and no error is raised.
         If ds.Tables(0).Rows.Count = 0 Then
         Else
@@ -97,14 +100,17 @@ Partial Module LorviVelF
         Dim dp As New OleDbDataAdapter
         Dim ds As New DataSet
 
-        cn.Open()
-        Dim sel As String = "Select * from FSites Where xSite = ?"
-        dp = New OleDbDataAdapter(sel, cn)
-        ds.Clear()
-        dp.SelectCommand.CommandText = sel
-        dp.SelectCommand.Parameters.AddWithValue("@xSite", CInt(Sitio))
-        dp.Fill(ds)
-        cn.Close()
+        Try
+            cn.Open()
+            Dim sel As String = "Select * from FSites Where xSite = ?"
+            dp = New OleDbDataAdapter(sel, cn)
+            ds.Clear()
+            dp.SelectCommand.CommandText = sel
+            dp.SelectCommand.Parameters.AddWithValue("@xSite", CInt(Sitio))
+            dp.Fill(ds)
+        Finally
+            cn.Close()
+        End Try
         If ds.Tables(0).Rows.Count = 0 Then
         Else
             Dim r As DataRow = ds.Tables(0).Rows(0)
