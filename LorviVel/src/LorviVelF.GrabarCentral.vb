@@ -1204,7 +1204,7 @@ Siguiente_T:
             Leer_Bloque(Sitio, 387, Tagb)
 
             Traza("Z-03 Block: " & I2)
-            If Trim(Mensaje1) = "ERROR" Then
+            If Trim(Tagb) = "ERROR" Then
                 Exit Sub
             End If
             DoEvents()
@@ -1517,7 +1517,7 @@ Siguiente_T:
                 Next I1
             Next I2
             Lugar_Error = "PRF-04"
-            For I2 = 145 To 146
+            For I2 = 145 To 147
                 For I1 = 0 To 63
                     Bloque_MemoriaUSB(I1 + (I2 * 64)) = 0
                 Next I1
