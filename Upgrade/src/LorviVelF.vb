@@ -606,7 +606,7 @@ ERRLeer_Bloque:
             Next
 
             '' Hay que tener en cuenta que si el orden leido es un error, no hay datos: 76 bytes
-            If Mid(Mensaje_Datos, 1, 3) = "@EE" Or Mid(Mensaje_Datos, 1, 3) = "@AR" Or Mid(Mensaje_Datos, 1, 3) = "@SR" Or Mid(Mensaje_Datos, 1, 3) = "@RR" Or Mid(Mensaje_Datos, 1, 2) = "@D" Or Mid(Mensaje_Datos, 1, 2) = "@F" Then
+            If Mid(Mensaje_Datos, 1, 3) = "@EE" Or Mid(Mensaje_Datos, 1, 3) = "@RO" Or Mid(Mensaje_Datos, 1, 3) = "@AR" Or Mid(Mensaje_Datos, 1, 3) = "@SR" Or Mid(Mensaje_Datos, 1, 3) = "@RR" Or Mid(Mensaje_Datos, 1, 2) = "@D" Or Mid(Mensaje_Datos, 1, 2) = "@F" Then
                 ' Lo ignoramos. Esta todo correcto.
             Else
                 ' The byte-10 terminator check applies only to USB and IP. A full reply there is
@@ -851,12 +851,14 @@ SALIR_USB:
         Buffer_USB_Entrada = Datos_Devueltos
         ' The device is closed after every request, and the next call enumerates and opens it
         ' again.
+        myHidDevice.MonitorDeviceEvents = False
         myHidDevice.CloseDevice()
 
         Return Buffer_USB_Entrada
 
 ' Any error returns @E6 in the 8201-byte buffer, which Leer_Datos passes on without retry.
 Err_Leer_Datos_USBHID:
+        If Not myHidDevice Is Nothing Then myHidDevice.MonitorDeviceEvents = False
         Datos_Devueltos(0) = Asc("@")
         Datos_Devueltos(1) = Asc("E")
         Datos_Devueltos(2) = Asc("6")
@@ -985,22 +987,22 @@ Err_Abrir_Puerto_IP:
         If I = 1 Then
             ' No es un error, sino que tarda en salir la confirmacion de la conexión
             ' Nueva manera de cerrar:
-            If Sitio = 1 Then tcpClient01 = New System.Net.Sockets.TcpClient
-            If Sitio = 2 Then tcpClient02 = New System.Net.Sockets.TcpClient
-            If Sitio = 3 Then tcpClient03 = New System.Net.Sockets.TcpClient
-            If Sitio = 4 Then tcpClient04 = New System.Net.Sockets.TcpClient
-            If Sitio = 5 Then tcpClient05 = New System.Net.Sockets.TcpClient
-            If Sitio = 6 Then tcpClient06 = New System.Net.Sockets.TcpClient
-            If Sitio = 7 Then tcpClient07 = New System.Net.Sockets.TcpClient
-            If Sitio = 8 Then tcpClient08 = New System.Net.Sockets.TcpClient
-            If Sitio = 9 Then tcpClient09 = New System.Net.Sockets.TcpClient
-            If Sitio = 10 Then tcpClient10 = New System.Net.Sockets.TcpClient
-            If Sitio = 11 Then tcpClient11 = New System.Net.Sockets.TcpClient
-            If Sitio = 12 Then tcpClient12 = New System.Net.Sockets.TcpClient
-            If Sitio = 13 Then tcpClient13 = New System.Net.Sockets.TcpClient
-            If Sitio = 14 Then tcpClient14 = New System.Net.Sockets.TcpClient
-            If Sitio = 15 Then tcpClient15 = New System.Net.Sockets.TcpClient
-            If Sitio = 16 Then tcpClient16 = New System.Net.Sockets.TcpClient
+            If Sitio = 1 Then tcpClient01.Close() : tcpClient01 = New System.Net.Sockets.TcpClient
+            If Sitio = 2 Then tcpClient02.Close() : tcpClient02 = New System.Net.Sockets.TcpClient
+            If Sitio = 3 Then tcpClient03.Close() : tcpClient03 = New System.Net.Sockets.TcpClient
+            If Sitio = 4 Then tcpClient04.Close() : tcpClient04 = New System.Net.Sockets.TcpClient
+            If Sitio = 5 Then tcpClient05.Close() : tcpClient05 = New System.Net.Sockets.TcpClient
+            If Sitio = 6 Then tcpClient06.Close() : tcpClient06 = New System.Net.Sockets.TcpClient
+            If Sitio = 7 Then tcpClient07.Close() : tcpClient07 = New System.Net.Sockets.TcpClient
+            If Sitio = 8 Then tcpClient08.Close() : tcpClient08 = New System.Net.Sockets.TcpClient
+            If Sitio = 9 Then tcpClient09.Close() : tcpClient09 = New System.Net.Sockets.TcpClient
+            If Sitio = 10 Then tcpClient10.Close() : tcpClient10 = New System.Net.Sockets.TcpClient
+            If Sitio = 11 Then tcpClient11.Close() : tcpClient11 = New System.Net.Sockets.TcpClient
+            If Sitio = 12 Then tcpClient12.Close() : tcpClient12 = New System.Net.Sockets.TcpClient
+            If Sitio = 13 Then tcpClient13.Close() : tcpClient13 = New System.Net.Sockets.TcpClient
+            If Sitio = 14 Then tcpClient14.Close() : tcpClient14 = New System.Net.Sockets.TcpClient
+            If Sitio = 15 Then tcpClient15.Close() : tcpClient15 = New System.Net.Sockets.TcpClient
+            If Sitio = 16 Then tcpClient16.Close() : tcpClient16 = New System.Net.Sockets.TcpClient
             Resume REINTENTAR
         End If
         Sw_Error_Abrir_Puerto = True
@@ -1312,6 +1314,7 @@ Err_Leer_Datos_IP:
         Return Buffer_USB_Entrada
 
 Err_Leer_Datos_IP:
+        tcpClient.Close()
         Call Visualizar_Error("LorviVelF - Leer_Datos_IP ")
         Return Buffer_USB_Entrada
 
@@ -1564,15 +1567,17 @@ Err_Convertir_Datos_Bloque:
         Do While SEMAFORO = "ROJO"
             Esperar(1)
         Loop
-        ' Every path from here must reach the VERDE assignment below, or later reads and writes
-        ' wait forever.
+        ' The flag is given back even when the write throws (a site whose panel can't be
+        ' reached): left "ROJO", later reads and writes would wait for it forever.
         SEMAFORO = "ROJO"
 
-        If TIPO_CONEXION = "USB" Then Datos_Devueltos = Grabar_Datos_Usb(Sitio, Mensaje_Datos)
-        If TIPO_CONEXION = "IP" Then Datos_Devueltos = Grabar_Datos_IP(Sitio, Mensaje_Datos)
-        If TIPO_CONEXION = "USBHID" Then Datos_Devueltos = Grabar_Datos_UsbHID(Sitio, Mensaje_Datos)
-
-        SEMAFORO = "VERDE"
+        Try
+            If TIPO_CONEXION = "USB" Then Datos_Devueltos = Grabar_Datos_Usb(Sitio, Mensaje_Datos)
+            If TIPO_CONEXION = "IP" Then Datos_Devueltos = Grabar_Datos_IP(Sitio, Mensaje_Datos)
+            If TIPO_CONEXION = "USBHID" Then Datos_Devueltos = Grabar_Datos_UsbHID(Sitio, Mensaje_Datos)
+        Finally
+            SEMAFORO = "VERDE"
+        End Try
 
         Return Datos_Devueltos
 
@@ -1846,6 +1851,7 @@ Err_Convertir_Datos_Bloque:
 
 SEGUIR:
 
+            If Not myHidDevice Is Nothing Then myHidDevice.MonitorDeviceEvents = False
             If Sitio = 1 Then
                 myHidDevice.CloseDevice()
                 myHidDevice = Nothing
@@ -1878,6 +1884,7 @@ SEGUIR:
 ' With no matching device the Else branch does nothing and control falls through to this label.
 ' The caller then gets 76 spaces, the same as on an error.
 Err_Grabar_Datos_UsbHID:
+        If Not myHidDevice Is Nothing Then myHidDevice.MonitorDeviceEvents = False
         Return Encoding.Default.GetBytes(Space(76))
     End Function
 
