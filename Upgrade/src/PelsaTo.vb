@@ -6,6 +6,9 @@ Module PelsaTo
     ''' </summary>
     Public deviceNotificationHandle As IntPtr
 
+    Private Declare Auto Function UnregisterDeviceNotification Lib "user32.dll" _
+        (ByVal Handle As IntPtr) As Boolean
+
     Public Structure SP_DEVINFO_DATA
         Public cbSize As Integer
         Public ClassGuid As Guid
@@ -156,6 +159,11 @@ Module PelsaTo
                         ' the device and open it again.
                         SW_CONECTADO = False
                         myDeviceDetected = False
+                        myWinUsbDevice.CloseDeviceHandle()
+                        If Not deviceNotificationHandle.Equals(IntPtr.Zero) Then
+                            UnregisterDeviceNotification(deviceNotificationHandle)
+                            deviceNotificationHandle = IntPtr.Zero
+                        End If
                     End If
                 End If
             End If
