@@ -15,6 +15,8 @@ Public Class Upgrade1
         Usuario = ""
         BASE_DATOS = "DatsysNet.mdb"
 
+        cmdExportar.Enabled = False
+        lblBoton2.Enabled = False
         Iniciar_BD()
         Cargar_Parametros()
 
@@ -71,8 +73,10 @@ L0:
     ''' regular.
     ''' </summary>
     Private Sub cmdConvertir_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdConvertir.MouseMove
-        Dim MiFuente As New Font(lblBoton1.Font, FontStyle.Italic)
-        lblBoton1.Font = MiFuente
+        If Not lblBoton1.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton1.Font, FontStyle.Italic)
+            lblBoton1.Font = MiFuente
+        End If
     End Sub
 
     Private Sub cmdExportar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExportar.MouseLeave
@@ -81,8 +85,10 @@ L0:
     End Sub
 
     Private Sub cmdExportar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdExportar.MouseMove
-        Dim MiFuente As New Font(lblBoton2.Font, FontStyle.Italic)
-        lblBoton2.Font = MiFuente
+        If Not lblBoton2.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton2.Font, FontStyle.Italic)
+            lblBoton2.Font = MiFuente
+        End If
     End Sub
 
     Private Sub cmdAyuda_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAyuda.MouseLeave
@@ -91,8 +97,10 @@ L0:
     End Sub
 
     Private Sub cmdAyuda_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdAyuda.MouseMove
-        Dim MiFuente As New Font(lblBoton3.Font, FontStyle.Italic)
-        lblBoton3.Font = MiFuente
+        If Not lblBoton3.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton3.Font, FontStyle.Italic)
+            lblBoton3.Font = MiFuente
+        End If
     End Sub
 
     Private Sub lblBoton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblBoton1.Click
@@ -147,8 +155,10 @@ L0:
     End Sub
 
     Private Sub lblBoton1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBoton1.MouseMove
-        Dim MiFuente As New Font(lblBoton1.Font, FontStyle.Italic)
-        lblBoton1.Font = MiFuente
+        If Not lblBoton1.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton1.Font, FontStyle.Italic)
+            lblBoton1.Font = MiFuente
+        End If
     End Sub
 
     Private Sub lblBoton2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblBoton2.MouseLeave
@@ -157,8 +167,10 @@ L0:
     End Sub
 
     Private Sub lblBoton2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBoton2.MouseMove
-        Dim MiFuente As New Font(lblBoton2.Font, FontStyle.Italic)
-        lblBoton2.Font = MiFuente
+        If Not lblBoton2.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton2.Font, FontStyle.Italic)
+            lblBoton2.Font = MiFuente
+        End If
     End Sub
 
     Private Sub lblBoton3_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblBoton3.MouseLeave
@@ -167,7 +179,9 @@ L0:
     End Sub
 
     Private Sub lblBoton3_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBoton3.MouseMove
-        Dim MiFuente As New Font(lblBoton3.Font, FontStyle.Italic)
-        lblBoton3.Font = MiFuente
+        If Not lblBoton3.Font.Italic Then
+            Dim MiFuente As New Font(lblBoton3.Font, FontStyle.Italic)
+            lblBoton3.Font = MiFuente
+        End If
     End Sub
 End Class
