@@ -1,6 +1,8 @@
 Imports System.Data.OleDb
 
 Public Class Upgrade2
+
+    Private bolConvertido As Boolean
     
     Private Sub Upgrade2_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
@@ -64,6 +66,7 @@ Public Class Upgrade2
         On Error GoTo Rt_Error
 
         bolInsert = False
+        bolConvertido = False
 
         Reloj(Me)
 
@@ -441,6 +444,7 @@ Public Class Upgrade2
                     'Por si hubiese problemas con claves duplicadas
                     On Error Resume Next
                     ADOADT.Update(CONSLT_DESTINO)
+                    If Err.Number <> 0 Then CONSLT_DESTINO.RejectChanges()
                     On Error GoTo Rt_Error
 
                     PosError = "62"
@@ -504,6 +508,7 @@ Public Class Upgrade2
                     On Error Resume Next
 
                     ADOADT5.Update(aCons2)
+                    If Err.Number <> 0 Then aCons2.RejectChanges()
 
                     On Error GoTo Rt_Error
 
@@ -616,6 +621,7 @@ Public Class Upgrade2
 
         MsgBox(Mensaje("Upgrade40", 3), MsgBoxStyle.Information, Me.Name)
 
+        bolConvertido = True
         Me.Close()
         Exit Sub
 Rt_Error_1:
@@ -628,6 +634,7 @@ Rt_Error_1:
         Exit Sub
 Rt_Error_2:
 
+        ADOConnOrigen.Close() : ADOConn.Close()
         Command1.Enabled = True
         Flecha(Me)
 
@@ -640,6 +647,7 @@ Rt_Error:
             ' bolInsert is set just before each Update and, in the main copy loop, cleared right
             ' after it. While it is set, reg is the row whose insert failed.
             If bolInsert = True Then
+                Resp = -1
                 If UCase(Campo) = "FCONFIG" Then
                     'Tengo problemas en ajs importa primero los 8 parametros
                     PosError = "90"
@@ -656,7 +664,7 @@ Rt_Error:
                     Resp = ADOComm.ExecuteNonQuery
                 End If
 
-                If UCase(Campo) = "FGROUP" Then
+                If UCase(Glb_Tabla) = "FGROUP" Then
                     PosError = "92"
                     SQL = "Delete * from FGroup Where xGroups = " & Valor(Validar(reg("xGroups")))
                     ADOComm = New OleDbCommand(SQL, ADOConn)
@@ -702,8 +710,8 @@ Rt_Error:
                 ' Resume re-runs the failed Update once the destination row with the same key has
                 ' been deleted. For these tables a later row therefore replaces an earlier one
                 ' with the same key. An error number 5 raised outside an insert is skipped with
-                ' Resume Next.
-                Resume
+                ' Resume Next. When no clashing row was deleted, the error is reported.
+                If Resp > 0 Then Resume
             Else
                 Resume Next
             End If
@@ -711,6 +719,9 @@ Rt_Error:
 
         Command1.Enabled = True
         Flecha(Me)
+
+        If Not ADOConnOrigen Is Nothing Then ADOConnOrigen.Close()
+        If Not ADOConn Is Nothing Then ADOConn.Close()
 
         Visualizar_Error(Me.Name & " - Conversion (" & PosError & ":" & Campo & " - " & NombreCampo & ") ")
 
@@ -784,9 +795,10 @@ Rt_Error:
         Crear_Bd()
 
         Convertir_BD()
+        If bolConvertido = False Then Exit Sub
 
-        ' Convertir_BD reports its own errors and returns in every case, so these lines also run
-        ' after a failed conversion.
+        ' Convertir_BD reports its own errors and returns in every case. These lines run only
+        ' after a successful conversion.
         Directorio_Upgrade = "Jalnotor+Data_" & NombreBase & "\DatsysNet.mdb"
 
         My.Forms.Upgrade1.cmdExportar.Enabled = True
