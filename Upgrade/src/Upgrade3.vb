@@ -427,12 +427,14 @@ ErrBD:
         Exit Sub
 
 ErrGrabar:
+        ConexionDestino.Close()
         Command1.Enabled = True
         Flecha(Me)
         MsgBox(Mensaje("Upgrade", 11), MsgBoxStyle.Information, Me.Name)
         Exit Sub
 
 Err_Grabar:
+        ConexionDestino.Close()
         Command1.Enabled = True
         Flecha(Me)
         Visualizar_Error(Me.Name & " - Upload")
