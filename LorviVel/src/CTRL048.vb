@@ -954,6 +954,7 @@ Continuar:
 Error_:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, vbOKOnly + MsgBoxStyle.Critical, Me.Name)
         Db.Close()
+        FileClose(1)
         Barra1.Visible = False
     End Sub
     Private Sub Crear_Xls()

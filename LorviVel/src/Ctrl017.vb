@@ -1099,6 +1099,7 @@ Error_Crear_Txt:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
 
         Db.Close()
+        FileClose(1)
 
         Barra1.Visible = False
 

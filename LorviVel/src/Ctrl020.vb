@@ -826,6 +826,7 @@ Err_Imprimir:
 Err_Imprimir:
         MsgBox("Process 1: " & Err.Number & " - " & Err.Description, MsgBoxStyle.Critical, Me.Name)
         Db.Close()
+        FileClose(1)
         Barra1.Visible = False
 
     End Sub
