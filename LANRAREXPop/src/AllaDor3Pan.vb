@@ -54,9 +54,9 @@ Public Class AllaDor3Pan
         ' initial check.
         Sw_Inicio = True
 
-        Visualizar_Video(AllaDor2.Fecha_Video_General)
-
         Timer1.Enabled = True
+
+        Visualizar_Video(AllaDor2.Fecha_Video_General)
 
     End Sub
 
@@ -232,6 +232,8 @@ Public Class AllaDor3Pan
         Exit Sub
 
 Salir:
+        Timer1.Enabled = False
+        lblVideo2.Text = Err.Description
 
     End Sub
 

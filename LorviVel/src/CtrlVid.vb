@@ -237,6 +237,7 @@ Salir:
     Puertohttp = ""
     SwProceso = "05"
     If ds.Tables(0).Rows.Count = 0 Then
+      cn.Close()
       MsgBox(Mensaje(Me.Name, 1), MsgBoxStyle.Information, Me.Name)
       Me.Close()
       Exit Sub
@@ -384,6 +385,10 @@ Salir:
     Exit Sub
 
 EnProceso:
+    cn.Close()
+    Timer1.Enabled = False
+    MsgBox(Mensaje(Me.Name, 1), MsgBoxStyle.Information, Me.Name)
+    Me.Close()
 
   End Sub
 
