@@ -942,6 +942,7 @@ Process1_Error:
         Barra1.Visible = False
 
         If Not oExcel Is Nothing Then
+            oExcel.DisplayAlerts = False
             oExcel.Quit()
             oExcel = Nothing
         End If

@@ -827,6 +827,7 @@ Wto_Error:
 
         ' Excel is quit on failure too, so a hidden instance is not left running after an error.
         If Not ApExcel Is Nothing Then
+            ApExcel.DisplayAlerts = False
             ApExcel.Quit()
             ApExcel = Nothing
         End If

@@ -1060,6 +1060,7 @@ Error_:
         Barra1.Visible = False
         Db.Close()
         If objectExcel IsNot Nothing Then
+            objectExcel.DisplayAlerts = False
             objectExcel.Quit()
             objectExcel = Nothing
         End If

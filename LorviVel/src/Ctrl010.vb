@@ -771,6 +771,7 @@ Salida:
         Barra1.Visible = False
         Db.Close()
         If Not Fichero Is Nothing Then
+            Fichero.DisplayAlerts = False
             Fichero.Quit()
             Fichero = Nothing
         End If

@@ -951,6 +951,7 @@ Error_Proceso1:
         Db.Close()
         ' Excel is also quit on failure, so a hidden instance is not left running.
         If Not App Is Nothing Then
+            App.DisplayAlerts = False
             App.Quit()
             App = Nothing
         End If

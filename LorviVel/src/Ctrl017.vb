@@ -1235,6 +1235,7 @@ Error_Crear_Xls:
         Db.Close()
 
         If app IsNot Nothing Then
+            app.DisplayAlerts = False
             app.Quit()
             app = Nothing
         End If

@@ -940,6 +940,7 @@ Err_Imprimir:
         ' Excel is also quit on failure, so a failed export does not leave the hidden instance
         ' running.
         If oExcel Is Nothing = False Then
+            oExcel.DisplayAlerts = False
             oExcel.Quit()
             oExcel = Nothing
         End If

@@ -573,6 +573,7 @@ Falla:
         Db.Close()
         ' Falla also quits Excel, so a failed export does not leave the hidden instance running.
         If Not App Is Nothing Then
+            App.DisplayAlerts = False
             App.Quit()
             App = Nothing
         End If

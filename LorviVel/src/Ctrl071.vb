@@ -931,6 +931,7 @@ Err_Crear_Xls:
         Db.Close()
 
         If Not App_Excel Is Nothing Then
+            App_Excel.DisplayAlerts = False
             App_Excel.Quit()
             App_Excel = Nothing
         End If

@@ -1060,6 +1060,7 @@ error_Renamed:
         Barra1.Visible = False
         Db.Close()
         If Not (AppExcel Is Nothing) Then
+            AppExcel.DisplayAlerts = False
             AppExcel.Quit()
             AppExcel = Nothing
         End If

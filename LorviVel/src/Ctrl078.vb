@@ -431,6 +431,7 @@ MyError:
         Barra1.Visible = False
         Db.Close()
         If Not aplicacionExcel Is Nothing Then
+            aplicacionExcel.DisplayAlerts = False
             aplicacionExcel.Quit()
             aplicacionExcel = Nothing
         End If
