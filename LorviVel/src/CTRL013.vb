@@ -69,7 +69,7 @@ Friend Class Ctrl013
     Dim Texto As New Phrase
     Dim cb As PdfContentByte
 
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl013
     Private Shared m_InitializingDefInstance As Boolean
 
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
@@ -78,18 +78,18 @@ Friend Class Ctrl013
         InitializeComponent()
     End Sub
 
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl013
         Get
             ' A new instance is created whenever none is stored or the stored one was disposed.
             ' m_InitializingDefInstance is True only during that construction.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl013()
                 m_InitializingDefInstance = False
             End If
             Return m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl013)
             m_vb6FormDefInstance = Value
         End Set
     End Property

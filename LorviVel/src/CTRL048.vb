@@ -56,13 +56,13 @@ Friend Class Ctrl048
     End Sub
 
 #Region "Upgrade Support "
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl048
 	Private Shared m_InitializingDefInstance As Boolean
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl048
 		Get
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
 				m_InitializingDefInstance = True
-				m_vb6FormDefInstance = New Ctrl002()
+				m_vb6FormDefInstance = New Ctrl048()
 				m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance

@@ -1,6 +1,6 @@
 Friend Class Ctrl004
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl004
     Private Shared m_InitializingDefInstance As Boolean
 
     Private Db As New OleDb.OleDbConnection(CONEXIONMDB)
@@ -12,16 +12,16 @@ Friend Class Ctrl004
     Private SwPrim As Boolean
     Private TB As Control
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl004
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl004()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl004)
             m_vb6FormDefInstance = Value
         End Set
     End Property

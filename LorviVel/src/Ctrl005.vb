@@ -13,7 +13,7 @@ Imports System.Runtime.InteropServices
 Friend Class Ctrl005
 	Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl005
     Private Shared m_InitializingDefInstance As Boolean
 
     Private Db As New OleDbConnection(CONEXIONMDB)
@@ -24,16 +24,16 @@ Friend Class Ctrl005
     Dim SwPrim As Boolean
     Private TB As Control
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl005
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl005()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl005)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -6,16 +6,16 @@ Partial Friend Class Ctrl006
     ''' <summary>
     ''' Creates a new instance when none exists or the previous one was disposed.
     ''' </summary>
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl006
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl006()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl006)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -122,7 +122,7 @@ Partial Friend Class Ctrl006
     ''' Shared fields hold one value across all instances of this form for the life of the
     ''' application domain.
     ''' </summary>
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl006
     ''' <summary>
     ''' This flag is Shared as well, so it is seen by every instance at once.
     ''' </summary>

@@ -1,9 +1,9 @@
 Friend Class Ctrl010
     Inherits System.Windows.Forms.Form
 #Region "Upgrade Support "
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl010
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl010
         Get
             ' A new instance is created when none exists or the previous one was disposed, which
             ' happens when a shown form is closed.
@@ -11,12 +11,12 @@ Friend Class Ctrl010
                 ' m_InitializingDefInstance is true only while the constructor runs inside this
                 ' getter.
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl010()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl010)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -12,7 +12,7 @@ Friend Class Ctrl015
 #Region "Declaraciones"
 #Region "Variables"
 #Region "Públicas"
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl015
     Private Shared m_InitializingDefInstance As Boolean
 #End Region
 
@@ -63,18 +63,18 @@ Friend Class Ctrl015
         InitializeComponent()
     End Sub
 
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl015
         Get
             ' Creates a new instance when none exists or the previous one was disposed, so a
             ' closed form is never returned.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl015()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl015)
             m_vb6FormDefInstance = Value
         End Set
     End Property

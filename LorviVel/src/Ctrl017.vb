@@ -50,20 +50,20 @@ Friend Class Ctrl017
         'This call is required by the Windows Form Designer.
         InitializeComponent()
     End Sub
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl017
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl017()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl017)
             m_vb6FormDefInstance = Value
         End Set
     End Property
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl017
     Private Shared m_InitializingDefInstance As Boolean
 #End Region
 

@@ -67,7 +67,7 @@ Partial Friend Class Ctrl018
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
 #End Region
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl018
     Private Shared m_InitializingDefInstance As Boolean
 
     ''' <summary>

@@ -49,18 +49,18 @@ Partial Friend Class Ctrl020
 
     End Sub
 #Region "Upgrade Support "
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl020
 	Private Shared m_InitializingDefInstance As Boolean
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl020
 		Get
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
 				m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl020()
 				m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance
 		End Get
-		Set(ByVal Value As Ctrl002)
+		Set(ByVal Value As Ctrl020)
 			m_vb6FormDefInstance = Value
 		End Set
 	End Property

@@ -21,22 +21,22 @@ Friend Class Ctrl021
     ''' </summary>
     Dim Sw_Primera_Central As Boolean
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl021
     Private Shared m_InitializingDefInstance As Boolean
     ''' <summary>
-    ''' Creates a new Ctrl002 when none exists or the last one was disposed.
+    ''' Creates a new Ctrl021 when none exists or the last one was disposed.
     ''' m_InitializingDefInstance is True only while that constructor runs.
     ''' </summary>
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl021
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl021()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl021)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -39,19 +39,19 @@ Friend Class Ctrl041
     Dim Contador_Paginas, Contador_Lineas As Double
     Dim Texto As New iTextSharp.text.Phrase
     Dim cb As iTextSharp.text.pdf.PdfContentByte
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl041
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl041
         Get
             ' A new instance is created when none exists or the last one was disposed.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002
+                m_vb6FormDefInstance = New Ctrl041
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal value As Ctrl002)
+        Set(ByVal value As Ctrl041)
             m_vb6FormDefInstance = value
         End Set
     End Property

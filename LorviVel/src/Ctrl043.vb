@@ -48,20 +48,20 @@ Friend Class Ctrl043
     Dim cb As PdfContentByte
 
 #Region "Upgrade Support "
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl043
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl043
         Get
             ' A disposed form cannot be shown again, so a new instance replaces it instead of
             ' being returned.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl043()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl043)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 Friend Class Ctrl046
     Inherits System.Windows.Forms.Form
 
-    Shared m_vb6FormDefInstance As Ctrl002
+    Shared m_vb6FormDefInstance As Ctrl046
     Shared m_InitializingDefInstance As Boolean
 
     Dim Db As New OleDbConnection(CONEXIONMDB)
@@ -15,16 +15,16 @@ Friend Class Ctrl046
     Dim I As Integer
     Dim SwPrim As Boolean
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl046
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002
+                m_vb6FormDefInstance = New Ctrl046
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl046)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -3,7 +3,7 @@ Option Explicit On
 Friend Class Ctrl053
     Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl053
     Private Shared m_InitializingDefInstance As Boolean
 
     ''' <summary>
@@ -33,16 +33,16 @@ Friend Class Ctrl053
     Dim Bloque_Completo, Bloque, BloqueTag As String
     Dim Sw_Cargando_Lineas As Boolean
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl053
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl053()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl053)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -5,7 +5,7 @@ Imports System.Data.OleDb
 Imports System.Xml
 Friend Class Ctrl063
     Inherits System.Windows.Forms.Form
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl063
     Private Shared m_InitializingDefInstance As Boolean
     Public Sub New()
         MyBase.New()
@@ -14,16 +14,16 @@ Friend Class Ctrl063
         InitializeComponent()
 
     End Sub
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl063
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023
+                m_vb6FormDefInstance = New Ctrl063
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl063)
             m_vb6FormDefInstance = Value
         End Set
     End Property

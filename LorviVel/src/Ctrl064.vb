@@ -12,20 +12,20 @@ Partial Class Ctrl064
         InitializeComponent()
     End Sub
 
-    Public Overloads Shared Property DefInstance() As Ctrl002
+    Public Overloads Shared Property DefInstance() As Ctrl064
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl064()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl064)
             m_vb6FormDefInstance = Value
         End Set
     End Property
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl064
     Private Shared m_InitializingDefInstance As Boolean
 
     Private Sub Ctrl064_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

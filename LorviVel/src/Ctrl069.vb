@@ -6,7 +6,7 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 Friend Class Ctrl069
     Inherits System.Windows.Forms.Form
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl069
     Private Shared m_InitializingDefInstance As Boolean
     Dim Db As OleDbConnection = New OleDbConnection(CONEXIONMDB)
     Dim Da As OleDbDataAdapter = New OleDbDataAdapter()
@@ -58,16 +58,16 @@ Friend Class Ctrl069
     ''' <summary>
     ''' Creates a new instance when none is held or the held one has been disposed.
     ''' </summary>
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl069
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl069()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl069)
             m_vb6FormDefInstance = Value
         End Set
     End Property

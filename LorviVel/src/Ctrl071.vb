@@ -9,7 +9,7 @@ Imports System.IO
 Partial Friend Class Ctrl071
     Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl071
     Private Shared m_InitializingDefInstance As Boolean
 
     Private Db As OleDbConnection = New OleDbConnection(CONEXIONMDB)
@@ -45,16 +45,16 @@ Partial Friend Class Ctrl071
     ''' A new form is created when none exists or the last one was disposed.
     ''' m_InitializingDefInstance is True only while that constructor runs.
     ''' </summary>
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl071
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl071()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl071)
             m_vb6FormDefInstance = Value
         End Set
     End Property

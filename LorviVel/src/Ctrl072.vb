@@ -73,18 +73,18 @@ Friend Class Ctrl072
     End Sub
 
 #Region "Upgrade Support "
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl072
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl072
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl072()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal value As Ctrl023)
+        Set(ByVal value As Ctrl072)
             m_vb6FormDefInstance = value
         End Set
     End Property

@@ -9,7 +9,7 @@ Imports System.Data.OleDb
 Friend Class Ctrl073
     Inherits System.Windows.Forms.Form
 
-    Private Shared m_vb6FormDefInstance As Ctrl002
+    Private Shared m_vb6FormDefInstance As Ctrl073
     Private Shared m_InitializingDefInstance As Boolean
 
     Dim Db As New OleDbConnection(CONEXIONMDB)
@@ -36,16 +36,16 @@ Friend Class Ctrl073
         InitializeComponent()
     End Sub
 
-    Public Shared Property DefInstance() As Ctrl002
+    Public Shared Property DefInstance() As Ctrl073
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl073()
                 m_InitializingDefInstance = False
             End If
             Return m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl002)
+        Set(ByVal Value As Ctrl073)
             m_vb6FormDefInstance = Value
         End Set
     End Property

@@ -34,18 +34,18 @@ Friend Class Ctrl078
     Dim cb As itextsharp.text.pdf.PdfContentByte
 
 #Region "Upgrade Support "
-    Private Shared m_vb6FormDefInstance As Ctrl023
+    Private Shared m_vb6FormDefInstance As Ctrl078
     Private Shared m_InitializingDefInstance As Boolean
-    Public Shared Property DefInstance() As Ctrl023
+    Public Shared Property DefInstance() As Ctrl078
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl023()
+                m_vb6FormDefInstance = New Ctrl078()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As Ctrl023)
+        Set(ByVal Value As Ctrl078)
             m_vb6FormDefInstance = Value
         End Set
     End Property

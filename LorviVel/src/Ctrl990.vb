@@ -8,15 +8,15 @@ Friend Class Ctrl990
 	End Sub
 
 #Region "Upgrade Support "
-	Private Shared m_vb6FormDefInstance As Ctrl002
+	Private Shared m_vb6FormDefInstance As Ctrl990
 	Private Shared m_InitializingDefInstance As Boolean
-	Public Shared Property DefInstance() As Ctrl002
+	Public Shared Property DefInstance() As Ctrl990
 		Get
 			' The shared instance is created on first use and again whenever the previous one has
 			' been disposed.
 			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New Ctrl002()
+                m_vb6FormDefInstance = New Ctrl990()
                 m_InitializingDefInstance = False
 			End If
 			DefInstance = m_vb6FormDefInstance
