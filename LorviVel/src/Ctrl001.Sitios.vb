@@ -583,8 +583,8 @@ cambio_de_central:
 
         Call Leer_Bloque(Central_Seleccionada, dfecha, Bloque)
 
-        ' Nothing is written when the read returns nothing.
-        If Trim(Bloque) = "" Then Exit Sub
+        ' Nothing is written when the read returns nothing or fails.
+        If Trim(Bloque) = "" Or Trim(Bloque) = "ERROR" Then Exit Sub
 
         ' Only the 43rd character, the access-mode byte, is replaced; the rest of block 6 is
         ' written back unchanged. Chr("0") converts the string to the number 0, so the byte
@@ -610,7 +610,7 @@ cambio_de_central:
 
         Call Leer_Bloque(Central_Seleccionada, dfecha, Bloque)
 
-        If Trim(Bloque) = "" Then Exit Sub
+        If Trim(Bloque) = "" Or Trim(Bloque) = "ERROR" Then Exit Sub
 
         ' Writes code 1 at position 43. Leer_Tipo_Acceso reads that back as mode 3 (universal), so
         ' M2 is the universal option.
@@ -633,7 +633,7 @@ cambio_de_central:
 
         Call Leer_Bloque(Central_Seleccionada, dfecha, Bloque)
 
-        If Trim(Bloque) = "" Then Exit Sub
+        If Trim(Bloque) = "" Or Trim(Bloque) = "ERROR" Then Exit Sub
 
         ' Writes code 2 at position 43. Leer_Tipo_Acceso reads that back as mode 2 (prohibited),
         ' so M3 is the prohibited option.
