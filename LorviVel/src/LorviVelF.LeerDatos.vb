@@ -173,7 +173,7 @@ Partial Module LorviVelF
             End If
 
             'Usamos estos comando que tienen solo un byte de respuesta.
-            If Mid(Mensaje_Datos, 1, 3) = "@EE" Or Mid(Mensaje_Datos, 1, 3) = "@AR" Or Mid(Mensaje_Datos, 1, 3) = "@SR" Or Mid(Mensaje_Datos, 1, 3) = "@RR" Or Mid(Mensaje_Datos, 1, 2) = "@D" Or Mid(Mensaje_Datos, 1, 2) = "@F" Then
+            If Mid(Mensaje_Datos, 1, 3) = "@EE" Or Mid(Mensaje_Datos, 1, 3) = "@RO" Or Mid(Mensaje_Datos, 1, 3) = "@AR" Or Mid(Mensaje_Datos, 1, 3) = "@SR" Or Mid(Mensaje_Datos, 1, 3) = "@RR" Or Mid(Mensaje_Datos, 1, 2) = "@D" Or Mid(Mensaje_Datos, 1, 2) = "@F" Then
                 'Usamos estos comando que tienen solo un byte de respuesta. El byte de respuesta en todos 20 en hexadecimal.
             Else
                 If TIPO_CONEXION <> "USBHID" Then
@@ -370,12 +370,14 @@ Partial Module LorviVelF
 
         Respuesta = bData
         Leer_Datos_USBHID = Respuesta
+        myHidDevice.MonitorDeviceEvents = False
         myHidDevice.CloseDevice()
 
         Return Leer_Datos_USBHID
 
 vb1:
         If Not myHidDevice Is Nothing Then
+            myHidDevice.MonitorDeviceEvents = False
             myHidDevice.CloseDevice()
         End If
         Respuesta(0) = Asc("@")
