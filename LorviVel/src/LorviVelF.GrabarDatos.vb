@@ -409,24 +409,32 @@ Salir:
 
         ' The device is closed after every exchange and reopened on the next call.
         If Sitio = 1 Then
+            Hid_Device01.MonitorDeviceEvents = False
             Hid_Device01.CloseDevice()
             Hid_Device01 = Nothing
         End If
         If Sitio = 2 Then
+            Hid_Device02.MonitorDeviceEvents = False
             Hid_Device02.CloseDevice()
             Hid_Device02 = Nothing
         End If
         If Sitio = 3 Then
+            Hid_Device03.MonitorDeviceEvents = False
             Hid_Device03.CloseDevice()
             Hid_Device03 = Nothing
         End If
         If Sitio > 3 Then
+            Hid_Device04.MonitorDeviceEvents = False
             Hid_Device04.CloseDevice()
             Hid_Device04 = Nothing
         End If
         Return Enviado_Datos_Leido
 Salir:
         ' On any error, 76 spaces are returned, which the caller sees as a failed read-back.
+        If Not Hid_Device01 Is Nothing Then Hid_Device01.MonitorDeviceEvents = False
+        If Not Hid_Device02 Is Nothing Then Hid_Device02.MonitorDeviceEvents = False
+        If Not Hid_Device03 Is Nothing Then Hid_Device03.MonitorDeviceEvents = False
+        If Not Hid_Device04 Is Nothing Then Hid_Device04.MonitorDeviceEvents = False
         Return System.Text.Encoding.Default.GetBytes(Space(76))
     End Function
 
@@ -461,9 +469,7 @@ Salir:
                 If Milisegundo > 1000 Then Milisegundo = 1000
                 If Milisegundo <> 0 Then System.Threading.Thread.Sleep(Milisegundo)
                 If Lectura.DataAvailable Then
-                    ' A single Read takes whatever has arrived, up to 76 bytes. Unfilled positions
-                    ' of the new array stay zero.
-                    Lectura.Read(Espacio_Mensaje, 0, 76)
+                    Leer_Completo(Lectura, Espacio_Mensaje, Mensaje_Datos)
                     Enviado_Datos_Leido = Espacio_Mensaje
                     Exit Do
                 End If
@@ -517,7 +523,7 @@ Salir:
                 If Milisegundo > 1000 Then Milisegundo = 1000
                 If Milisegundo <> 0 Then System.Threading.Thread.Sleep(Milisegundo)
                 If Lectura.DataAvailable Then
-                    Lectura.Read(Espacio_Mensaje, 0, 76)
+                    Leer_Completo(Lectura, Espacio_Mensaje, Mensaje_Datos)
                     Enviado_Datos_Leido = Espacio_Mensaje
                     Exit Do
                 End If

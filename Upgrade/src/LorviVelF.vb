@@ -1009,6 +1009,19 @@ Err_Abrir_Puerto_IP:
 
     End Sub
 
+    Private Sub Leer_Completo(ByVal Wnet As System.Net.Sockets.NetworkStream, ByVal Buffer As Byte(), ByVal Orden As String)
+        Dim Leidos As Integer = Wnet.Read(Buffer, 0, Buffer.Length)
+        Dim N As Integer = Leidos
+        ' Only whole frames are waited for: the orders that Leer_Datos lets answer with one byte
+        ' and "@E" error replies keep the single read.
+        If Mid(Orden, 1, 3) = "@EE" Or Mid(Orden, 1, 3) = "@AR" Or Mid(Orden, 1, 3) = "@SR" Or Mid(Orden, 1, 3) = "@RR" Or Mid(Orden, 1, 2) = "@D" Or Mid(Orden, 1, 2) = "@F" Then Exit Sub
+        If Chr(Buffer(0)) & Chr(Buffer(1)) = "@E" Then Exit Sub
+        Do While N > 0 And Leidos < Buffer.Length
+            N = Wnet.Read(Buffer, Leidos, Buffer.Length - Leidos)
+            Leidos += N
+        Loop
+    End Sub
+
     Public Function Leer_Datos_IP(ByVal Sitio As Object, ByVal Mensaje_Datos As Object) As Byte()
         Dim bdMDB As New System.Data.OleDb.OleDbConnection(CONEXIONMDB)
         Dim ADO_Sitio As New System.Data.OleDb.OleDbDataAdapter
@@ -1136,9 +1149,7 @@ Err_Abrir_Puerto_IP:
         Stream.Write(Buffer_USB_Salida, 0, Buffer_USB_Salida.Length)
 
         ReDim Buffer_IP_Entrada(0 To 75)
-        ' One Read returns whatever has arrived, from 1 up to 76 bytes, and bytes not received
-        ' stay 0. It blocks until data arrives unless a receive timeout is set on the client.
-        Stream.Read(Buffer_IP_Entrada, 0, 76)
+        Leer_Completo(Stream, Buffer_IP_Entrada, Mensaje_Datos)
 
         Return Buffer_IP_Entrada
 
@@ -1985,9 +1996,7 @@ REIN:
 
                 ' Tiene algo mas que leer.
                 If networkStream.DataAvailable Then
-                    ' This is a single Read, so bytes that have not arrived yet stay 0 in
-                    ' Buffer_IP_Entrada.
-                    networkStream.Read(Buffer_IP_Entrada, 0, 76)
+                    Leer_Completo(networkStream, Buffer_IP_Entrada, Mensaje_Datos)
 
                     Buffer_USB_Entrada = Buffer_IP_Entrada
                     Exit Do
