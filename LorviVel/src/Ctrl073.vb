@@ -827,7 +827,7 @@ Error_:
             If DataGrid1.CurrentCellAddress.X >= 1 And DataGrid1.CurrentCellAddress.X <= 5 Then
                 Posicionar_Celda()
             End If
-            If DataGrid1.CurrentCellAddress.X >= 6 And DataGrid1.CurrentCellAddress.X <= 12 Then
+            If DataGrid1.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell And DataGrid1.CurrentCellAddress.X >= 6 And DataGrid1.CurrentCellAddress.X <= 12 Then
                 If DataGrid1.Item(DataGrid1.CurrentCellAddress.X, DataGrid1.CurrentCellAddress.Y).Value = True Then
                     DataGrid1.Item(DataGrid1.CurrentCellAddress.X, DataGrid1.CurrentCellAddress.Y).Value = False
                 Else
