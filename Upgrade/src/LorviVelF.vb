@@ -142,6 +142,7 @@ Module LorviVelF
         Return Encoding.Default.GetString(Datos_Recibidos)
 
 ERR_Leer_Estado_Reles:
+        bdMDB.Close()
         Call Visualizar_Error("LorviVelF Leer_Estado_Reles")
         Exit Function
 
@@ -219,6 +220,7 @@ ERR_Leer_Estado_Reles:
         Return Encoding.Default.GetString(Datos_Recibidos)
 
 ERR_Leer_Estado_Entradas:
+        bdMDB.Close()
         Call Visualizar_Error("LorviVelF Leer_Estado_Entradas")
         Exit Function
     End Function
@@ -320,6 +322,7 @@ ERR_Leer_Estado_Entradas:
 
         Exit Function
 ERR_Leer_Fecha_Hora:
+        bdMDB.Close()
         Call Visualizar_Error("LorviVelF Leer_Fecha_Hora")
         Exit Function
     End Function
@@ -477,6 +480,8 @@ ERRLeer_Bloque:
             Resume
         End If
 
+        bdMDB.Close()
+        Bloque = "ERROR"
         Call Visualizar_Error("LorviVelF Leer_Bloque. Proceso: " & Proceso)
     End Sub
 
