@@ -150,6 +150,7 @@ Error_Video:
         Exit Sub
 
 FinLoad:
+        MibdVido.Close()
         MsgBox(Mensaje("Ctrl068", 1), MsgBoxStyle.Information, Me.Name)
 
     End Sub

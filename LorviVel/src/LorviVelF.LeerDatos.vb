@@ -376,6 +376,7 @@ Partial Module LorviVelF
         Return Leer_Datos_USBHID
 
 vb1:
+        oConn.Close()
         If Not myHidDevice Is Nothing Then
             myHidDevice.MonitorDeviceEvents = False
             myHidDevice.CloseDevice()
@@ -437,7 +438,9 @@ Intenta2:
         Exit Sub
 
 No_Puerto:
+        oConn.Close()
         If NumAtentoError = 1 Then
+            tcpClient901.Close()
             tcpClient901 = New TcpClient()
             Resume Intenta2
         End If

@@ -167,6 +167,8 @@ Error1:
         tcpClient901.Close()
         Return Lect
 Error1:
+        Cnn.Close()
+        tcpClient901.Close()
         Vector(0) = Asc("@")
         Vector(1) = Asc("E")
         Vector(2) = Asc("6")
@@ -247,6 +249,7 @@ Error1:
         Return RECE
 
 Error1:
+        Cnn.Close()
         Vector(0) = Asc("@")
         Vector(1) = Asc("E")
         Vector(2) = Asc("6")
@@ -337,6 +340,7 @@ Error1:
         Return Lect
 
 Error1:
+        Cnn.Close()
         Visualizar_Error("LorviVelF - Leer_Datos_IP ")
         ClienteConnection.Close()
         Return Lect

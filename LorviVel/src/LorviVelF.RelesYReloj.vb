@@ -146,13 +146,16 @@ Partial Module LorviVelF
         Dim dp As New OleDbDataAdapter
         Dim ds As New DataSet
 
-        cn.Open()
-        Dim sel As String = "Select * from FSites Where xSite = " & Sitio
-        dp = New OleDbDataAdapter(sel, cn)
-        ds.Clear()
-        dp.SelectCommand.CommandText = sel
-        dp.Fill(ds)
-        cn.Close()
+        Try
+            cn.Open()
+            Dim sel As String = "Select * from FSites Where xSite = " & Sitio
+            dp = New OleDbDataAdapter(sel, cn)
+            ds.Clear()
+            dp.SelectCommand.CommandText = sel
+            dp.Fill(ds)
+        Finally
+            cn.Close()
+        End Try
         If ds.Tables(0).Rows.Count = 0 Then
         Else
             Dim r As DataRow = ds.Tables(0).Rows(0)
