@@ -140,11 +140,12 @@ Public Class VideoTests
         End If
         If F.Name.StartsWith("CtrlVid") AndAlso LorviVel.LorviVel.Instruccion_General = "CAMARA PLAY" Then
             ' The recorded viewer, modal over Ctrl018, is closed once it has shown a frame and its
-            ' timer has stopped, or its clock has stood still for 2 s.
+            ' timer has stopped, or its clock has stood still for 5 s (each tick asks the recorder over
+            ' HTTP, so on a busy machine a clock that still runs can stand for a couple of seconds).
             Dim Reloj As Timer = If(TypeOf F Is CtrlVid, CType(F, CtrlVid).Timer1, If(TypeOf F Is CtrlVidPan, CType(F, CtrlVidPan).Timer1, CType(F, CtrlVidVisio).Timer1))
             Dim Etiqueta As String = F.Controls("lblVideo2").Text
             If Etiqueta <> Mostrado Then Mostrado = Etiqueta : Quieto = Now
-            If Mostrado = "" OrElse (Reloj.Enabled AndAlso Now < Quieto.AddSeconds(2)) Then Return False
+            If Mostrado = "" OrElse (Reloj.Enabled AndAlso Now < Quieto.AddSeconds(5)) Then Return False
             Grabado = F
             Parado = Not Reloj.Enabled
             F.Close()
