@@ -61,44 +61,27 @@ Salir1:
 Error1:
         Cnn.Close()
         If I = 1 Then
-            If Sitio = 1 Then Cerrar_Cliente(tcpClient01) : tcpClient01 = New System.Net.Sockets.TcpClient
-            If Sitio = 2 Then Cerrar_Cliente(tcpClient02) : tcpClient02 = New System.Net.Sockets.TcpClient
-            If Sitio = 3 Then Cerrar_Cliente(tcpClient03) : tcpClient03 = New System.Net.Sockets.TcpClient
-            If Sitio = 4 Then Cerrar_Cliente(tcpClient04) : tcpClient04 = New System.Net.Sockets.TcpClient
-            If Sitio = 5 Then Cerrar_Cliente(tcpClient05) : tcpClient05 = New System.Net.Sockets.TcpClient
-            If Sitio = 6 Then Cerrar_Cliente(tcpClient06) : tcpClient06 = New System.Net.Sockets.TcpClient
-            If Sitio = 7 Then Cerrar_Cliente(tcpClient07) : tcpClient07 = New System.Net.Sockets.TcpClient
-            If Sitio = 8 Then Cerrar_Cliente(tcpClient08) : tcpClient08 = New System.Net.Sockets.TcpClient
-            If Sitio = 9 Then Cerrar_Cliente(tcpClient09) : tcpClient09 = New System.Net.Sockets.TcpClient
-            If Sitio = 10 Then Cerrar_Cliente(tcpClient10) : tcpClient10 = New System.Net.Sockets.TcpClient
-            If Sitio = 11 Then Cerrar_Cliente(tcpClient11) : tcpClient11 = New System.Net.Sockets.TcpClient
-            If Sitio = 12 Then Cerrar_Cliente(tcpClient12) : tcpClient12 = New System.Net.Sockets.TcpClient
-            If Sitio = 13 Then Cerrar_Cliente(tcpClient13) : tcpClient13 = New System.Net.Sockets.TcpClient
-            If Sitio = 14 Then Cerrar_Cliente(tcpClient14) : tcpClient14 = New System.Net.Sockets.TcpClient
-            If Sitio = 15 Then Cerrar_Cliente(tcpClient15) : tcpClient15 = New System.Net.Sockets.TcpClient
-            If Sitio = 16 Then Cerrar_Cliente(tcpClient16) : tcpClient16 = New System.Net.Sockets.TcpClient
+            If Sitio = 1 Then tcpClient01.Close() : tcpClient01 = New System.Net.Sockets.TcpClient
+            If Sitio = 2 Then tcpClient02.Close() : tcpClient02 = New System.Net.Sockets.TcpClient
+            If Sitio = 3 Then tcpClient03.Close() : tcpClient03 = New System.Net.Sockets.TcpClient
+            If Sitio = 4 Then tcpClient04.Close() : tcpClient04 = New System.Net.Sockets.TcpClient
+            If Sitio = 5 Then tcpClient05.Close() : tcpClient05 = New System.Net.Sockets.TcpClient
+            If Sitio = 6 Then tcpClient06.Close() : tcpClient06 = New System.Net.Sockets.TcpClient
+            If Sitio = 7 Then tcpClient07.Close() : tcpClient07 = New System.Net.Sockets.TcpClient
+            If Sitio = 8 Then tcpClient08.Close() : tcpClient08 = New System.Net.Sockets.TcpClient
+            If Sitio = 9 Then tcpClient09.Close() : tcpClient09 = New System.Net.Sockets.TcpClient
+            If Sitio = 10 Then tcpClient10.Close() : tcpClient10 = New System.Net.Sockets.TcpClient
+            If Sitio = 11 Then tcpClient11.Close() : tcpClient11 = New System.Net.Sockets.TcpClient
+            If Sitio = 12 Then tcpClient12.Close() : tcpClient12 = New System.Net.Sockets.TcpClient
+            If Sitio = 13 Then tcpClient13.Close() : tcpClient13 = New System.Net.Sockets.TcpClient
+            If Sitio = 14 Then tcpClient14.Close() : tcpClient14 = New System.Net.Sockets.TcpClient
+            If Sitio = 15 Then tcpClient15.Close() : tcpClient15 = New System.Net.Sockets.TcpClient
+            If Sitio = 16 Then tcpClient16.Close() : tcpClient16 = New System.Net.Sockets.TcpClient
             Resume Salir1
         End If
 
         Sw_Error_Abrir_Puerto = True
 
-    End Sub
-
-    Private Sub Cerrar_Cliente(ByVal Cliente As TcpClient)
-        If Cliente IsNot Nothing Then Cliente.Close()
-    End Sub
-
-    Private Sub Leer_Completo(ByVal Wnet As NetworkStream, ByVal Buffer As Byte(), ByVal Orden As String)
-        Dim Leidos As Integer = Wnet.Read(Buffer, 0, Buffer.Length)
-        Dim N As Integer = Leidos
-        ' Only whole frames are waited for: the orders that Leer_Datos lets answer with one byte
-        ' and "@E" error replies keep the single read.
-        If Mid(Orden, 1, 3) = "@EE" Or Mid(Orden, 1, 3) = "@AR" Or Mid(Orden, 1, 3) = "@SR" Or Mid(Orden, 1, 3) = "@RR" Or Mid(Orden, 1, 2) = "@D" Or Mid(Orden, 1, 2) = "@F" Then Exit Sub
-        If Chr(Buffer(0)) & Chr(Buffer(1)) = "@E" Then Exit Sub
-        Do While N > 0 And Leidos < Buffer.Length
-            N = Wnet.Read(Buffer, Leidos, Buffer.Length - Leidos)
-            Leidos += N
-        Loop
     End Sub
 
     ' --------------------------------------------------------------------------------

@@ -709,6 +709,20 @@ Salir:
 
     End Function
 
+    ''' <summary>A panel's reply over IP, read whole although it may come in several pieces.</summary>
+    Public Sub Leer_Completo(ByVal Wnet As System.Net.Sockets.NetworkStream, ByVal Buffer As Byte(), ByVal Orden As String)
+        Dim Leidos As Integer = Wnet.Read(Buffer, 0, Buffer.Length)
+        Dim N As Integer = Leidos
+        ' Only whole frames are waited for: the orders that Leer_Datos lets answer with one byte
+        ' and "@E" error replies keep the single read.
+        If Mid(Orden, 1, 3) = "@EE" Or Mid(Orden, 1, 3) = "@AR" Or Mid(Orden, 1, 3) = "@SR" Or Mid(Orden, 1, 3) = "@RR" Or Mid(Orden, 1, 2) = "@D" Or Mid(Orden, 1, 2) = "@F" Then Exit Sub
+        If Chr(Buffer(0)) & Chr(Buffer(1)) = "@E" Then Exit Sub
+        Do While N > 0 And Leidos < Buffer.Length
+            N = Wnet.Read(Buffer, Leidos, Buffer.Length - Leidos)
+            Leidos += N
+        Loop
+    End Sub
+
     Public Function Pasar_Ascii_a_4_Bits(ByVal Numero As Object) As String
 
         Dim Divisor As Integer
