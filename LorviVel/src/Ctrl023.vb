@@ -108,9 +108,8 @@ Friend Class Ctrl023
 
         If Trim(TextBox1.Text) <> "" Then
             ' Exporting onto the working database itself is refused and goes straight to the
-            ' failure message. The dialog gives a full path and BASE_DATOS is relative, so both are
-            ' compared as full paths.
-            If UCase(System.IO.Path.GetFullPath(Replace(TextBox1.Text, "\", "/"))) = UCase(System.IO.Path.GetFullPath(Replace(BASE_DATOS, "\", "/"))) Then
+            ' failure message.
+            If Es_Base_Datos(TextBox1.Text) Then
                 GoTo Error_Archivo
             End If
             ' Kill raises an error when a file does not exist; Resume Next lets a first export
@@ -312,7 +311,7 @@ Error_Conexion:
         ' control falls into Error_Archivo.
         g = g + 1
         If g < 20 Then
-            Reabrir_Conexion(Db1)
+            Reabrir_Conexiones(Db1)
             Resume
         End If
 Error_Archivo:
@@ -325,13 +324,23 @@ Error_Archivo:
 
     End Sub
 
-    Private Sub Reabrir_Conexion(ByVal Conexion As OleDbConnection)
+    ''' <summary>Closes the connections, waits a second and opens them again; a reopen that fails is left to the next retry.</summary>
+    Friend Shared Sub Reabrir_Conexiones(ByVal ParamArray Conexiones() As OleDbConnection)
         Try
-            Conexion.Close()
+            For Each Conexion As OleDbConnection In Conexiones
+                Conexion.Close()
+            Next
             Esperar(1)
-            Conexion.Open()
+            For Each Conexion As OleDbConnection In Conexiones
+                Conexion.Open()
+            Next
         Catch
         End Try
     End Sub
+
+    ''' <summary>Whether the file is the working database. The dialogs give a full path and BASE_DATOS is relative, so both are compared as full paths.</summary>
+    Friend Shared Function Es_Base_Datos(ByVal Archivo As String) As Boolean
+        Return UCase(System.IO.Path.GetFullPath(Replace(Archivo, "\", "/"))) = UCase(System.IO.Path.GetFullPath(Replace(BASE_DATOS, "\", "/")))
+    End Function
 
 End Class

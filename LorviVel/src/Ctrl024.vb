@@ -122,7 +122,7 @@ Partial Class Ctrl024
         Dim Con2 As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & TextBox1.Text)
         ' A file equal to BASE_DATOS, compared as full paths without regard to case, is not copied,
         ' because emptying the tables would also empty the source.
-        If UCase(System.IO.Path.GetFullPath(Replace(TextBox1.Text, "\", "/"))) = UCase(System.IO.Path.GetFullPath(Replace(BASE_DATOS, "\", "/"))) Then
+        If Ctrl023.Es_Base_Datos(TextBox1.Text) Then
             Call Habilitar_Botones()
             Exit Sub
         Else
@@ -481,7 +481,7 @@ MalPath:
         If Error_Renamed < 20 Then
             ' Both connections are closed and reopened before Resume runs the failing statement
             ' again. A reopen that fails is left to the next retry.
-            Call Reabrir_Conexiones(Con2, Con)
+            Call Ctrl023.Reabrir_Conexiones(Con2, Con)
 
             Resume
         End If
@@ -493,17 +493,6 @@ MalPath:
         Call Flecha(Me)
         ' Shows the step that gave up, with its error number in the title.
         MsgBox(Mensaje("Ctrl023", 25) & "P: " & Paso, MsgBoxStyle.Information, Err.Number & " - " & Me.Text)
-    End Sub
-
-    Private Sub Reabrir_Conexiones(ByVal Con2 As OleDb.OleDbConnection, ByVal Con As OleDb.OleDbConnection)
-        Try
-            Con2.Close()
-            Con.Close()
-            Call Esperar(1)
-            Con2.Open()
-            Con.Open()
-        Catch
-        End Try
     End Sub
 
     Private Sub Habilitar_Botones()
