@@ -218,8 +218,13 @@ Salir:
         ' second until it is no longer "ROJO", then take it.
         While SEMAFORO = "ROJO" : Esperar(1) : End While
         SEMAFORO = "ROJO"
-        Enviado_Datos_Leido = Grabar_Datos_IP_Lector(Sitio, Periferico, Mensaje_Datos)
-        SEMAFORO = "VERDE"
+        ' Given back even when the write throws (a reader that can't be reached), as in
+        ' Grabar_Datos.
+        Try
+            Enviado_Datos_Leido = Grabar_Datos_IP_Lector(Sitio, Periferico, Mensaje_Datos)
+        Finally
+            SEMAFORO = "VERDE"
+        End Try
         Return Enviado_Datos_Leido
     End Function
 
