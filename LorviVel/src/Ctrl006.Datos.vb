@@ -256,7 +256,7 @@ Err_Cargar_datos:
                                     Habilitar_Controles()
                                     Exit Sub
                                 End If
-                                If HoraI = HoraF And MinI > MinF Then
+                                If HoraI > HoraF Or (HoraI = HoraF And MinI > MinF) Then
                                     MsgBox(Mensaje(Me.Name, 3), MsgBoxStyle.Information, Me.Name)
                                     TBt.Focus()
                                     Flecha(Me)

@@ -510,9 +510,9 @@ Error_:
                 Exit Sub
             End If
 
-            ' Within one range this rejects only a start and end in the same hour with the later
-            ' start minutes, e.g. 08:40 to 08:10.
-            If H1 = H2 And M1 > M2 Then
+            ' Within one range this rejects an end earlier than the start, e.g. 08:40 to 08:10 or
+            ' 10:00 to 09:30.
+            If H1 > H2 Or (H1 = H2 And M1 > M2) Then
                 MsgBox(Mensaje("Ctrl006", 3), MsgBoxStyle.Information, Me.Name)
                 DataGrid1.CurrentCell = DataGrid1.Rows(I).Cells(2)
                 Flecha(Me)
@@ -551,7 +551,7 @@ Error_:
                 Exit Sub
             End If
 
-            If H1 = H2 And M1 > M2 Then
+            If H1 > H2 Or (H1 = H2 And M1 > M2) Then
                 MsgBox(Mensaje("Ctrl006", 3), MsgBoxStyle.Information, Me.Name)
                 DataGrid1.CurrentCell = DataGrid1.Rows(I).Cells(4)
                 Flecha(Me)
