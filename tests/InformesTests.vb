@@ -156,14 +156,20 @@ Public Class InformesTests
 
     Public Shared Sub Presencia()
         Movimientos()
+        ' Tag 13 has only an exit, listed right after tag 12's day.
+        Ejecutar(LorviVel.LorviVel.BASE_DATOS, "insert into FTag (xTag, xName) values (13, 'Titular Trece')")
+        Ejecutar(LorviVel.LorviVel.BASE_DATOS, "insert into FMvtos (xSite, xDate, xTag, xDoor, xLine, xType) values (1, '" & Format(Now.AddDays(-1), "yyyy-MM-dd") & " 18:00:00', 13, 2, 5, 0)")
         Exportar(New LorviVel.Ctrl017, Sub(F)
                                            CType(Hallar(F, "Combobox1"), ComboBox).SelectedItem = "12 - Titular Doce"
-                                           CType(Hallar(F, "ComboBox2"), ComboBox).SelectedItem = "12 - Titular Doce"
+                                           CType(Hallar(F, "ComboBox2"), ComboBox).SelectedItem = "13 - Titular Trece"
                                            CType(Hallar(F, "Command3"), Button).PerformClick()
                                            CType(Hallar(F, "Button8"), Button).PerformClick()
                                        End Sub, {"Titular Doce"}, {"Titular Once"}, "ComboImpre", "btnImprimirOk")
-        ' 09:00 to 17:00: the hours column of the .xls reads 8,00.
-        Assert.Contains(vbTab & "8,00", File.ReadAllText(Directory.GetFiles("C:/LANRAREX/Temp", "*.xls").Single(), Encoding.Default))
+        ' 09:00 to 17:00: the hours column of the .xls reads 8,00; tag 13's exit gets no hours
+        ' from tag 12's entry (09:00 to 18:00, 9,00).
+        Dim Hoja As String = File.ReadAllText(Directory.GetFiles("C:/LANRAREX/Temp", "*.xls").Single(), Encoding.Default)
+        Assert.Contains(vbTab & "8,00", Hoja)
+        Assert.DoesNotContain(vbTab & "9,00", Hoja)
     End Sub
 
     <Fact>

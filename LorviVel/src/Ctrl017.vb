@@ -505,8 +505,9 @@ Error_Configurar_Columnas:
 
             ' An exit is ignored while the day's entry count is still zero, so hours are only
             ' taken once an entry has set Hora_Entrada. The count tested here is the one in effect
-            ' before the user and day breaks below are applied.
-            If Texto = "S" And Tiem_Parc_Usua = 0 Then
+            ' before the user and day breaks below are applied, so a user's first movement being an
+            ' exit is ignored too: Hora_Entrada still holds the previous user's entry.
+            If Texto = "S" And (Tiem_Parc_Usua = 0 Or Tag_Ant <> Valor(Validar(Fila.Item("xTag")))) Then
                 GoTo sig_marca
             End If
 
