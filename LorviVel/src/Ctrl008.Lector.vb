@@ -341,6 +341,8 @@ Salir:  'Esperamos que todos están disponibles o error
         Paso = "25"
         'Separa los datos de la cadena que se escriben en la variable
         DatosRecibidos = System.Text.Encoding.Default.GetString(DatosGrabar_Array)
+        ' A refused write keeps the codes the reader still has.
+        If Mid(DatosRecibidos, 1, 2) = "@E" Then MsgBox(LorviVel.Mensaje("Ctrl032", 58), MsgBoxStyle.Information, LorviVel.Mensaje("General", 5005)) : Exit Sub
         Paso = "26"
         DatosRecibidos = Mid(DatosRecibidos, 12, 64)
 
