@@ -483,6 +483,7 @@ Salir:
         Dim Ds As New DataSet
 
         PARAMETRO_IDIOMA = 1
+        IDENTIFICADOR_USB = 0
 
         Conex.Open()
 
@@ -541,7 +542,6 @@ Salir:
 
         SEGUNDOS_REFRESCO_GRID = 0
         SEGUNDOS_ACTUALIZACION_CENTRAL = 0
-        IDENTIFICADOR_USB = 0
 
         Conex.Open()
 
