@@ -83,6 +83,12 @@ Public Class EditoresCentralTests
             Assert.Equal(830.0, CDbl(Filas.Rows(0)("xHourI1")))
             ' Schedule 3 at bytes 18-26: days 1010100 and a 0 bit, then the four times BCD.
             Assert.Equal({&HA8, &H8, &H30, &H12, &H45, &H15, &H0, &H19, &H30}, Octetos(0, 18, 9))
+            ' An end hour earlier than the start (08:30 to 07:45) is refused and nothing is saved.
+            Assert.Contains(Mensaje("Ctrl006", 3), Abrir(Of Ctrl073)(Sub(H)
+                                                                      H.DataGrid1.Item(3, 2).Value = "07:45"
+                                                                      H.Command3.PerformClick()
+                                                                  End Sub))
+            Assert.Equal(1245.0, CDbl(Tabla(BASE_DATOS, "Select xHourF1 from FHour where xSite = 1 and xHour like 'H03%'").Rows(0)(0)))
         End Using
     End Sub
 
@@ -323,6 +329,10 @@ Public Class EditoresCentralTests
             Dim Orden As String = Encriptar_Comunicacion(CentralSimulada.CODIGO_SITIO, CentralSimulada.CODIGO_CENTRAL) & CentralSimulada.CODIGO_CENTRAL & "0001"
             Dim Respuesta As Byte() = Leer_Datos_Lector(1, 7, "@RB" & String.Concat(Enumerable.Range(0, 8).Select(Function(I) Chr(Convert.ToInt32(Orden.Substring(I * 2, 2), 16)))))
             Assert.Equal(New String(Chr(0), 5) & "1234ABC" & Chr(&HA) & Chr(&H1B) & Chr(&H2C) & Chr(&H3D), Text.Encoding.Default.GetString(Respuesta, 11, 16))
+            ' A reader that answers no more fails the export and leaves the panel link free.
+            Ejecutar(BASE_DATOS, "Update FDoor set xPortLec = 9 where xSite = 1 and xDoor = 7")
+            Assert.Equal({Mensaje("Ctrl011", 5)}, Abrir(Of Ctrl077)(Sub(M) M.Command1.PerformClick()))
+            Assert.Equal("VERDE", SEMAFORO)
         End Using
     End Sub
 
