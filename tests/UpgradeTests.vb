@@ -63,6 +63,7 @@ Public Class UpgradeTests
     Public Sub Upgrade3_writes_each_doors_type_and_protection_into_the_panels_block_5()
         Nueva_Carpeta()
         En_Proceso("Tests.UpgradeTests.Exportar")
+        En_Proceso("Tests.UpgradeTests.Exportar_Sin_Respuesta")
     End Sub
 
     ''' <summary>
@@ -77,18 +78,7 @@ Public Class UpgradeTests
             LorviVel.LorviVel.SW_CONECTADO = True
             Dim Antes As String = ""
             LorviVel.LorviVelF.Leer_Bloque(1, 5, Antes)
-            Using Guia As New Conductor(Function(F)
-                                            Dim Puertas As Upgrade.Upgrade3 = TryCast(F, Upgrade.Upgrade3)
-                                            If Puertas Is Nothing Then Return False
-                                            Puertas.TextBox1.Text = "DatsysNet.mdb"
-                                            Puertas.Command1.PerformClick()
-                                            Puertas.Close()
-                                            Return True
-                                        End Function)
-                Forms.Upgrade1.Show()
-                Call New Upgrade.Upgrade3().ShowDialog()
-                Assert.Equal({"Conversión terminada."}, Guia.Mensajes)
-            End Using
+            Assert.Equal({"Conversión terminada."}, Exportar_Puertas())
             ' Upgrade3 sends its frames without waiting for an answer: the panel has the block a moment later.
             Dim Bloque As String = ""
             Esperar(Function()
@@ -99,5 +89,37 @@ Public Class UpgradeTests
             Assert.Equal(Antes.Remove(1, 31), Bloque.Remove(1, 31))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The same export to a panel that takes the connection and never answers: the read of block 5
+    ''' gives up, and the export ends in the error messages instead of hanging.
+    ''' </summary>
+    Public Shared Sub Exportar_Sin_Respuesta()
+        Preparar_Base()
+        Dim Muda As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Muda.Start()
+        Ejecutar("DatsysNet.mdb", "Update FSites set xIP = '127.0.0.1', xPortIP = " & CType(Muda.LocalEndpoint, Net.IPEndPoint).Port & ", xCodS = '12345678', xCodC = '4321' where xSite = 1")
+        Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'IP' where xCode = 105")
+        Dim Mensajes As List(Of String) = Exportar_Puertas()
+        Assert.Equal(LorviVel.LorviVel.Mensaje("Ctrl032", 58), Mensajes.First())
+        Assert.DoesNotContain("Conversión terminada.", Mensajes)
+        Muda.Stop()
+    End Sub
+
+    ''' <summary>Upgrade3, opened as Upgrade1's Export opens it, run on this installation's database; its messages.</summary>
+    Private Shared Function Exportar_Puertas() As List(Of String)
+        Using Guia As New Conductor(Function(F)
+                                        Dim Puertas As Upgrade.Upgrade3 = TryCast(F, Upgrade.Upgrade3)
+                                        If Puertas Is Nothing Then Return False
+                                        Puertas.TextBox1.Text = "DatsysNet.mdb"
+                                        Puertas.Command1.PerformClick()
+                                        Puertas.Close()
+                                        Return True
+                                    End Function)
+            Forms.Upgrade1.Show()
+            Call New Upgrade.Upgrade3().ShowDialog()
+            Return Guia.Mensajes
+        End Using
+    End Function
 
 End Class

@@ -711,6 +711,9 @@ Salir:
 
     ''' <summary>A panel's reply over IP, read whole although it may come in several pieces.</summary>
     Public Sub Leer_Completo(ByVal Wnet As System.Net.Sockets.NetworkStream, ByVal Buffer As Byte(), ByVal Orden As String)
+        ' A device that takes the order and never answers fails the read after 8 s, as a HID
+        ' report read does (TIEMPO_ESPERA_USBHID), instead of holding SEMAFORO forever.
+        Wnet.ReadTimeout = 8000
         Dim Leidos As Integer = Wnet.Read(Buffer, 0, Buffer.Length)
         Dim N As Integer = Leidos
         ' Only whole frames are waited for: the orders that Leer_Datos lets answer with one byte

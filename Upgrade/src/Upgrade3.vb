@@ -319,10 +319,11 @@ Err_Grabar:
             'Primer bloque 
             Comando1 = ""
             Dispositivo = ""
-            ' Reads block 5 of the panel into Dispositivo; the text "ERROR" marks a failed read.
+            ' Reads block 5 of the panel into Dispositivo; the text "ERROR", or the panel's "@E"
+            ' reply that Leer_Bloque has already reported, marks a failed read.
             Leer_Bloque(NumSite, 5, Dispositivo)
 
-            If Trim(Dispositivo) = "ERROR" Then
+            If Trim(Dispositivo) = "ERROR" Or Mid(Dispositivo, 1, 2) = "@E" Then
                 ' A failed read ends the whole run, so the remaining panels are not processed.
                 GoTo Err_Grabar
             Else
