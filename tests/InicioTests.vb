@@ -60,7 +60,8 @@ Public Class InicioTests
     End Sub
 
     ' Ctrl046 creates an installation by copying the database (its name typed in the InputBox); the
-    ' next start lists it, and choosing it opens its own database, which holds its name.
+    ' next start lists it, and choosing it opens its own database, which holds its name. The same
+    ' name typed again is refused with the error's message, and the installation stays.
     <Fact>
     Public Sub An_installation_created_in_Ctrl046_is_listed_chosen_and_opened()
         Preparar_Base()
@@ -70,10 +71,12 @@ Public Class InicioTests
 
     Public Shared Sub Instalacion_Nueva()
         Dim Principal As New Ctrl001
+        Dim Repetido As Boolean
         Using Guia As New Conductor(Function(F)
                                         If TypeOf F Is Ctrl046 Then
                                             Dim Eleccion As Ctrl046 = CType(F, Ctrl046)
                                             If Not Directory.Exists("Jalnotor+Data_Norte") Then Eleccion.Command1.PerformClick() : Return False
+                                            If Not Repetido Then Repetido = True : Eleccion.Command1.PerformClick() : Return False
                                             Eleccion.DataGrid1.CurrentCell = Eleccion.DataGrid1.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(0).Value) = "Norte").Cells(0)
                                             Eleccion.cmdOk.PerformClick()
                                         ElseIf TypeOf F Is Ctrl002 Then
@@ -88,6 +91,7 @@ Public Class InicioTests
                                         Return True
                                     End Function)
             Principal.Show()
+            Assert.Equal({"Path/File access error."}, Guia.Mensajes)
         End Using
         Assert.Equal("Jalnotor+Data_Norte\DatsysNet.mdb", LorviVel.LorviVel.BASE_DATOS)
         Assert.Equal("Norte", LorviVel.LorviVel.Nombre_Empresa)

@@ -169,7 +169,13 @@ Friend Class Ctrl046
         End If
 
         'creamos nuevo directorio de trabajo
-        MkDir("Jalnotor+Data_" & Inst)
+        ' A name already taken leaves that installation as it is, with the error's message.
+        Try
+            MkDir("Jalnotor+Data_" & Inst)
+        Catch Ex As IO.IOException
+            MsgBox(Ex.Message, MsgBoxStyle.Information, Mensaje(Me.Name, 5))
+            Exit Sub
+        End Try
 
         ' The new installation copies the selected installation's database, or the root database
         ' when the default row or an empty row is selected.
