@@ -631,10 +631,11 @@ Err_Renamed:
 
         Db.Open()
 
-        ' Clears every row of FVisit whatever the site, then sends visits to the central for the
-        ' chosen site only.
-        Criterio = "Delete from FVisit"
+        ' Clears the chosen site's visits, the rows this form shows, then sends that site's
+        ' visits to its central.
+        Criterio = "Delete from FVisitEx where xSite = ?"
         Comando = New OleDbCommand(Criterio, Db)
+        Comando.Parameters.AddWithValue("?", Valor(ComboSites.Text))
 
         Cambios = Comando.ExecuteNonQuery
 
