@@ -214,7 +214,7 @@ Module LorviVel
 
     Public Function Validar_Fecha(ByVal Fecha As String) As String
 
-        If Not IsDate(Fecha) Then Validar_Fecha = Format(Valor(Fecha), "00/00/00")
+        If Not IsDate(Fecha) Then Validar_Fecha = Format(Valor(Fecha), "00/00/00") Else Validar_Fecha = Fecha
 
     End Function
 
@@ -390,15 +390,16 @@ Salir:
         Final = Len(Texto)
         If Final = 0 Then Exit Function
 
-        For Indice = 1 To Final
+        ' From the end, so that a character taken out doesn't move those still to be read.
+        For Indice = Final To 1 Step -1
             If Mid(Texto, Indice, 1) = "," Then
                 Mid(Texto, Indice) = "."
             ElseIf Mid(Texto, Indice, 1) < "0" Or Mid(Texto, Indice, 1) > "9" Then
-                Texto = Strings.Left(Texto, Indice - 1) + Strings.Right(Texto, Final - Indice)
+                Texto = Strings.Left(Texto, Indice - 1) + Strings.Right(Texto, Len(Texto) - Indice)
             End If
         Next Indice
 
-        If Strings.Right(Texto, 1) < "0" Or Strings.Right(Texto, 1) > "9" Then
+        If Texto <> "" AndAlso (Strings.Right(Texto, 1) < "0" Or Strings.Right(Texto, 1) > "9") Then
             Texto = Strings.Left(Texto, Len(Texto) - 1)
         End If
 
@@ -1000,7 +1001,7 @@ Salir:
         Dim Command As OleDb.OleDbCommandBuilder
         Dim Fila As DataRow
 
-        Consulta = "Select * from FHist where Date = CVDate(#" & Format(Now, "mm-dd-yyyy") & "#) "
+        Consulta = "Select * from FHist where Date = CVDate(#" & Format(Now, "MM-dd-yyyy") & "#) "
         Adaptador = New OleDb.OleDbDataAdapter(Consulta, Conex)
 
 
@@ -1042,7 +1043,7 @@ Salir:
         Inherits DataGridView
 
         Public Overrides Function PreProcessMessage(ByRef msg As Message) As Boolean
-            If msg.Msg = 257 And msg.WParam.ToInt32 = 13 Then
+            If msg.Msg = 257 And msg.WParam.ToInt32 = 13 AndAlso CurrentCell IsNot Nothing Then
                 Dim row As Integer = 0
                 Dim col As Integer = 0
                 row = CurrentCell.RowIndex - 1
