@@ -252,6 +252,8 @@ ActionError:
     Private Sub Espera_Conexion_Camara(ByVal FechaPlay As String)
         Dim Contador As Double
         Do
+            ' Closing the window while this waits destroys the player (FormClosing).
+            If AxMedia1 Is Nothing Then Exit Do
             If AxMedia1.ConnectionStatus >= 48 Then
                 Reproducir(PB_ACTION_PLAY, FechaPlay)
                 Exit Do
@@ -262,6 +264,9 @@ ActionError:
                     Exit Do
                 End If
             End If
+            ' A millisecond between checks, with the window and the control handling their messages.
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
         Loop
     End Sub
     Private Function Reproducir(ByVal Accion, ByVal Instante) As String

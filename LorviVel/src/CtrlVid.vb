@@ -397,8 +397,10 @@ EnProceso:
     Dim Count As Double
     Do While True
 
+      ' Closing the window while this waits destroys the player (FormClosing).
+      If AxMedia1 Is Nothing Then Exit Do
       ' Playback is requested only once the status reaches 48. Otherwise the loop gives up after
-      ' 100000 checks.
+      ' 100000 checks, a millisecond apart.
       If AxMedia1.ConnectionStatus >= 48 Then
         Reproducir(1, FechaPlay)
         Exit Do
@@ -408,11 +410,14 @@ EnProceso:
         Timer1.Enabled = False
         MsgBox(Mensaje(Me.Name, 2), MsgBoxStyle.Information, Me.Name & " (" & AxMedia1.ConnectionStatus & ")")
         ' After this the control is Nothing, so later uses of AxMedia1 raise errors, which
-        ' Timer1_Tick and FormClosing handle.
+        ' Timer1_Tick and FormClosing handle; the playback buttons check for it.
         AxMedia1.DestroyMethod()
         AxMedia1 = Nothing
         Exit Do
       End If
+      ' The window and the control go on handling their messages while the connection is made.
+      System.Threading.Thread.Sleep(1)
+      Application.DoEvents()
 
     Loop
 
@@ -471,6 +476,8 @@ EnProceso:
 
   Private Sub btnPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlay.Click
 
+    ' A connection that timed out has destroyed the player (Espera_Conexion_Camara).
+    If AxMedia1 Is Nothing Then Exit Sub
     Reproducir(1, AxMedia1.Timestamp)
     lblVideo2.Text = Convertir_TimeStamp_Date(AxMedia1.Timestamp)
     Timer1.Enabled = True
@@ -479,9 +486,14 @@ EnProceso:
 
   Private Sub btnInicio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInicio.Click
 
+    ' A connection that timed out has destroyed the player (Espera_Conexion_Camara), before or
+    ' during this restart.
+    If AxMedia1 Is Nothing Then Exit Sub
     Reproducir(0, 0)
     AxMedia1.PlayControlMethod(2, Camara, CInt(UID))
-    Espera_Conexion_Camara(Fecha_Video_General)
+    ' Back to the window's start in recorder time, as Visualizar_Video set it.
+    Espera_Conexion_Camara(FechaHoraInicio)
+    If AxMedia1 Is Nothing Then Exit Sub
     lblVideo2.Text = Convertir_TimeStamp_Date(AxMedia1.Timestamp)
     Timer1.Enabled = True
 
@@ -490,6 +502,7 @@ EnProceso:
   Private Sub btnRev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRev.Click
 
     'Rebobinar
+    If AxMedia1 Is Nothing Then Exit Sub
     Reproducir(0, 0)
     AxMedia1.PlayControlMethod(2, Camara, CInt(UID))
     Reproducir(3, AxMedia1.Timestamp)
