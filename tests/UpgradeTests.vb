@@ -98,7 +98,7 @@ Public Class UpgradeTests
         Preparar_Base()
         Dim Muda As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         Muda.Start()
-        Ejecutar("DatsysNet.mdb", "Update FSites set xIP = '127.0.0.1', xPortIP = " & CType(Muda.LocalEndpoint, Net.IPEndPoint).Port & ", xCodS = '12345678', xCodC = '4321' where xSite = 1")
+        Ejecutar("DatsysNet.mdb", "Update FSites set xIP = '127.0.0.1', xPortIP = " & CType(Muda.LocalEndpoint, Net.IPEndPoint).Port & ", xCodS = '" & CentralSimulada.CODIGO_SITIO & "', xCodC = '" & CentralSimulada.CODIGO_CENTRAL & "' where xSite = 1")
         Ejecutar("DatsysNet.mdb", "Update FConfig set xText1 = 'IP' where xCode = 105")
         Dim Mensajes As List(Of String) = Exportar_Puertas()
         Assert.Equal(LorviVel.LorviVel.Mensaje("Ctrl032", 58), Mensajes.First())
